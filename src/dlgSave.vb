@@ -1,0 +1,11 @@
+Public Class dlgSave
+
+    ''' <summary>
+    ''' Always returns OK; the checked radio button carries the choice.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+
+    End Sub
+End Class

@@ -1,0 +1,9 @@
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region " Código generado por el Diseñador de Windows Forms "
+
+
+#End Region
+
+End Class
