@@ -597,6 +597,17 @@ Err_Click:
 		Exit Sub
 Err_Click: 
 	End Sub
+	
+	''' <summary>
+	''' Takes the user to the closure-time fields, which are enabled only for the modes Leading-Edge
+	''' to Debounce.
+	''' </summary>
+	Private Sub mnuChangeTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeTime.Click
+		On Error GoTo Err_Click
+		If txtHrs.Enabled Then txtHrs.Focus()
+		Exit Sub
+Err_Click: 
+	End Sub
 #End Region
 	''' <summary>
 	''' The dialog opens with the current port and startup settings. Cancel leaves all of them

@@ -1083,61 +1083,73 @@ Partial Public Class frmMain
         '
         Me.mnuChangeMap1.Index = 0
         Me.mnuChangeMap1.Text = "Input &1"
+        Me.mnuChangeMap1.Tag = "1"
         '
         'mnuChangeMap2
         '
         Me.mnuChangeMap2.Index = 1
         Me.mnuChangeMap2.Text = "Input &2"
+        Me.mnuChangeMap2.Tag = "2"
         '
         'mnuChangeMap3
         '
         Me.mnuChangeMap3.Index = 2
         Me.mnuChangeMap3.Text = "Input &3"
+        Me.mnuChangeMap3.Tag = "3"
         '
         'mnuChangeMap4
         '
         Me.mnuChangeMap4.Index = 3
         Me.mnuChangeMap4.Text = "Input &4"
+        Me.mnuChangeMap4.Tag = "4"
         '
         'mnuChangeMap5
         '
         Me.mnuChangeMap5.Index = 4
         Me.mnuChangeMap5.Text = "Input &5"
+        Me.mnuChangeMap5.Tag = "5"
         '
         'mnuChangeMap6
         '
         Me.mnuChangeMap6.Index = 5
         Me.mnuChangeMap6.Text = "Input &6"
+        Me.mnuChangeMap6.Tag = "6"
         '
         'mnuChangeMap7
         '
         Me.mnuChangeMap7.Index = 6
         Me.mnuChangeMap7.Text = "Input &7"
+        Me.mnuChangeMap7.Tag = "7"
         '
         'mnuChangeMap8
         '
         Me.mnuChangeMap8.Index = 7
         Me.mnuChangeMap8.Text = "Input &8"
+        Me.mnuChangeMap8.Tag = "8"
         '
         'mnuChangeMap9
         '
         Me.mnuChangeMap9.Index = 8
         Me.mnuChangeMap9.Text = "Input &9"
+        Me.mnuChangeMap9.Tag = "9"
         '
         'mnuChangeMap10
         '
         Me.mnuChangeMap10.Index = 9
         Me.mnuChangeMap10.Text = "Input 1&0"
+        Me.mnuChangeMap10.Tag = "10"
         '
         'mnuChangeMap11
         '
         Me.mnuChangeMap11.Index = 10
         Me.mnuChangeMap11.Text = "&Input 11"
+        Me.mnuChangeMap11.Tag = "11"
         '
         'mnuChangeMap12
         '
         Me.mnuChangeMap12.Index = 11
         Me.mnuChangeMap12.Text = "I&nput 12"
+        Me.mnuChangeMap12.Tag = "12"
         '
         'mnuChangeTime
         '

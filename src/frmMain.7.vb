@@ -12,6 +12,57 @@ Partial Public Class frmMain
 
 #Region "Form Code"
 
+    '*** SET UP THE RELAYS AND READ REGISTRY VALUES ON LOADING FORM ***
+	Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+		' A registry error jumps to the end and leaves the defaults in place.
+		On Error GoTo LoadError
+
+		Const cAppKey As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
+		Const cOptionsKey As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0\\Options"
+
+		Dim rkSettings As RegistryKey
+		Dim n As Short
+
+		For n = 0 To NUM_RELAYS
+			relRelays(n) = New Relay(NUM_INPUTS)
+		Next n
+		' The pictures lie beside the program.
+		sImgDir = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Me.GetType().Assembly.Location), "Images") & System.IO.Path.DirectorySeparatorChar
+
+		'*** Read form position and last file from registry ***
+		rkSettings = Registry.CurrentUser.OpenSubKey(cAppKey)
+		If Not (rkSettings Is Nothing) Then
+			Me.Location = New System.Drawing.Point(rkSettings.GetValue("Location X", Me.Location.X), rkSettings.GetValue("Location Y", Me.Location.Y))
+			sLastFile = rkSettings.GetValue("Last File", "")
+			rkSettings.Close()
+		End If
+
+		'*** Read COM Port and Startup values from registry ***
+		rkSettings = Registry.CurrentUser.OpenSubKey(cOptionsKey)
+		If Not (rkSettings Is Nothing) Then
+			nSerPort = rkSettings.GetValue("COM Port", nSerPort)
+			nAtStartup = rkSettings.GetValue("At Startup", nAtStartup)
+			rkSettings.Close()
+		End If
+		comSerPort.CommPort = nSerPort
+
+		' Showing relay 1 selects its Momentary mode and OR logic too, as the designer checks them
+		' in the menus.
+		cboRelNum.SelectedIndex = 0
+
+		' 1 reads the current pRex configuration, 2 loads the last configuration file, and 3
+		' keeps the new blank configuration.
+		Select Case nAtStartup
+			Case 1
+				mnuReadAll.PerformClick()
+			Case 2
+				OpenPrexFile(sLastFile)
+		End Select
+
+LoadError:
+
+	End Sub
+
     '*** SAVE REGISTRY VALUES ON CLOSING FORM ***
 	Private Sub frmMain_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
 		' Any registry error jumps to the end, so a failure in the first block also skips saving

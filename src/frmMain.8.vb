@@ -1376,6 +1376,42 @@ ErrHandler:	 								            'Error during Function execution
 
 EndFunction:
     End Function
+    ''' <summary>
+    ''' Writes one character to the port. With bGetAck it then waits, as GetString does, until the
+    ''' unit's echo of that character comes out of the receive buffer, passing over any other text
+    ''' that comes first. Returns 0 when sent (and echoed), 1 when the echo did not come within
+    ''' ACK_TIMEOUT ticks, and -1 if an error was raised, after setting the status text.
+    ''' </summary>
+    Private Function SendChar(ByVal cTxChar As Char, ByVal bGetAck As Boolean) As Integer
+        On Error GoTo ErrHandler
+
+        SendChar = -1
+        comSerPort.Output = CStr(cTxChar)
+        SendChar = 0
+        If bGetAck = False Then GoTo EndFunction
+
+        nTimer = 0
+        tmrTimer.Enabled = True
+        Do
+            If RcvCount > 0 Then
+                If ReadRcvBuffer() = cTxChar Then Exit Do
+            End If
+            System.Windows.Forms.Application.DoEvents()
+        Loop Until nTimer > ACK_TIMEOUT
+        tmrTimer.Enabled = False
+        If nTimer > ACK_TIMEOUT Then
+            'timed out waiting for the echo
+            SendChar = 1
+        End If
+        GoTo EndFunction
+
+ErrHandler:	 								            'Error during Function execution
+        txtStatus.Text = "Unexpected error sending data to the pRex (SendChar). Please try again."
+        GoTo EndFunction
+
+EndFunction:
+    End Function
+
     Private Function ReadRcvBuffer() As Char
 
         On Error GoTo ErrHandler

@@ -11,8 +11,6 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Const FILE_HEADER_LINE2 As String = """copyright 2004, SolleZo, Inc."","
-
     ''' <summary>
     ''' Writes the 16 relays as CSV lines that OpenPrexFile reads back by fixed character offsets.
     ''' The spacing, the "BIN"/"HEX" tags and the field widths here must stay in step with that
@@ -488,7 +486,9 @@ Handle_error:
 
     Private Sub Input_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgInput1.Click, imgInput2.Click, _
         imgInput3.Click, imgInput4.Click, imgInput5.Click, imgInput6.Click, imgInput7.Click, imgInput8.Click, imgInput9.Click, _
-        imgInput10.Click, imgInput11.Click, imgInput12.Click
+        imgInput10.Click, imgInput11.Click, imgInput12.Click, mnuChangeMap1.Click, mnuChangeMap2.Click, mnuChangeMap3.Click, _
+        mnuChangeMap4.Click, mnuChangeMap5.Click, mnuChangeMap6.Click, mnuChangeMap7.Click, mnuChangeMap8.Click, _
+        mnuChangeMap9.Click, mnuChangeMap10.Click, mnuChangeMap11.Click, mnuChangeMap12.Click
 
         On Error GoTo Handle_error
 

@@ -191,7 +191,9 @@ Partial Public Class frmMain
 	''' Sleep blocks the calling thread. On the form's thread it also stops painting and event
 	''' handling for that many milliseconds.
 	''' </summary>
-	Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
+	Private Sub Sleep(ByVal dwMilliseconds As Int32)
+		System.Threading.Thread.Sleep(dwMilliseconds)
+	End Sub
 
 	''' <summary>
 	''' These counts match the numbered controls: twelve imgInput pictures and map menu items, and
