@@ -92,39 +92,54 @@ Public Class RuleTests
 
     <Fact>
     Public Sub AUnitThatDoesNotAnswerEndsTheWaitsByTimeout()
-        ' A silent unit never echoes "p"; one that only echoes never shows the relay prompt.
-        Dim silent As New TcpListener(IPAddress.Loopback, 0)
-        Dim echoOnly As New TcpListener(IPAddress.Loopback, 0)
-        silent.Start()
-        echoOnly.Start()
-        Dim thEcho As New Threading.Thread(Sub()
-                                               Try
-                                                   Using client As TcpClient = echoOnly.AcceptTcpClient()
-                                                       Dim stream As NetworkStream = client.GetStream()
-                                                       Dim nByte As Integer = stream.ReadByte()
-                                                       Do While nByte >= 0
-                                                           stream.WriteByte(CByte(nByte))
-                                                           nByte = stream.ReadByte()
-                                                       Loop
-                                                   End Using
-                                               Catch ex As SocketException
-                                               End Try
-                                           End Sub) With {.IsBackground = True}
-        thEcho.Start()
-        Try
-            Using f As frmMain = OpenForm()
-                For Each listener As TcpListener In {silent, echoOnly}
-                    Environment.SetEnvironmentVariable("NETCOMM_COM1", "127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port)
-                    f.btnPgmAll.PerformClick()
-                    Assert.Equal("Case 3", f.txtStatus.Text)
-                    Assert.False(f.comSerPort.PortOpen)
-                Next
+        Using f As frmMain = OpenForm()
+            ' This unit shows the relay prompt but never echoes "c", so SendChar times out and
+            ' PC control stays off.
+            Using promptOnly As New FakeUnit("Relay number (1-16): ", False)
+                f.chkPCControl.Checked = True
+                Assert.False(f.btnMoment.Enabled)
+                Assert.False(RelayField(f, 0, "bPCControl"))
             End Using
-        Finally
-            silent.Stop()
-            echoOnly.Stop()
-        End Try
+            ' This one echoes "p" but never shows the relay prompt, so GetString times out and
+            ' programming stops at its first step.
+            Using echoOnly As New FakeUnit("", True)
+                f.btnPgmRelay.PerformClick()
+                Assert.Equal("Programming Relay 1", f.txtStatus.Text)
+            End Using
+            Assert.False(f.comSerPort.PortOpen)
+        End Using
     End Sub
+
+    ''' <summary>A unit on a free port that greets with a text, then echoes or stays silent.</summary>
+    Private Class FakeUnit
+        Implements IDisposable
+        Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 0)
+
+        Public Sub New(ByVal sGreeting As String, ByVal bEcho As Boolean)
+            listener.Start()
+            Environment.SetEnvironmentVariable("NETCOMM_COM1", "127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port)
+            Dim thUnit As New Threading.Thread(
+                Sub()
+                    Try
+                        Using client As TcpClient = listener.AcceptTcpClient()
+                            Dim stream As NetworkStream = client.GetStream()
+                            stream.Write(Text.Encoding.ASCII.GetBytes(sGreeting), 0, sGreeting.Length)
+                            Dim nByte As Integer = stream.ReadByte()
+                            Do While nByte >= 0
+                                If bEcho Then stream.WriteByte(CByte(nByte))
+                                nByte = stream.ReadByte()
+                            Loop
+                        End Using
+                    Catch ex As Exception
+                    End Try
+                End Sub) With {.IsBackground = True}
+            thUnit.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            listener.Stop()
+        End Sub
+    End Class
 
     <Fact>
     Public Sub APortThatCannotBeOpenedIsReportedAndTheWindowKeepsWorking()
