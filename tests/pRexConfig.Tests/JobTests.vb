@@ -16,11 +16,9 @@ Public Class JobTests
         End Using
         Using f As frmMain = OpenForm(2)
             Assert.Equal(1, f.cboRelMode.SelectedIndex)
-            Assert.Equal(FILE_TITLE & sPath, f.Text)
+            Assert.Equal("pRex Configuration Manager - " & sPath, f.Text)
         End Using
     End Sub
-
-    Private Const FILE_TITLE As String = "pRex Configuration Manager - "
 
     <Fact>
     Public Sub ChooseRelayByComboPictureAndMenu()
