@@ -15,6 +15,8 @@ Public Class AxNETComm
     Private WithEvents tmrPoll As New Timer With {.Interval = 10}
     Private tcpPort As TcpClient
     Private sInBuffer As String = ""
+    ''' <summary>One byte a character, as on a serial line.</summary>
+    Private Shared ReadOnly LATIN1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
 
     ''' <summary>Kept as the designer sets it, and otherwise unused.</summary>
     Public Property OcxState As AxHost.State
@@ -59,7 +61,7 @@ Public Class AxNETComm
 
     Public WriteOnly Property Output As Object
         Set(ByVal value As Object)
-            Dim bData As Byte() = System.Text.Encoding.GetEncoding(28591).GetBytes(CStr(value))
+            Dim bData As Byte() = LATIN1.GetBytes(CStr(value))
             tcpPort.GetStream().Write(bData, 0, bData.Length)
         End Set
     End Property
@@ -69,7 +71,7 @@ Public Class AxNETComm
         If tcpPort.Available = 0 Then Return
         Dim bData(tcpPort.Available - 1) As Byte
         Dim nRead As Integer = tcpPort.GetStream().Read(bData, 0, bData.Length)
-        sInBuffer &= System.Text.Encoding.GetEncoding(28591).GetString(bData, 0, nRead)
+        sInBuffer &= LATIN1.GetString(bData, 0, nRead)
         RaiseEvent OnComm(Me, EventArgs.Empty)
     End Sub
 
