@@ -399,8 +399,13 @@ Err_Click:
 					mnuChangeInmodeNil.Checked = True
 					mnuChangeInmodeNil.DefaultItem = True
 			End Select
-			' The value is written to the record of the relay currently selected in cboRelNum.
-			relRelays(cboRelNum.SelectedIndex).nInMode = nTemp
+			' The value is written to the record of the relay currently selected in cboRelNum: to
+			' nInModeUnlatch while it shows its unlatch settings, otherwise to nInMode.
+			If relRelays(cboRelNum.SelectedIndex).bIsAtUnlatch = False Then
+				relRelays(cboRelNum.SelectedIndex).nInMode = nTemp
+			Else
+				relRelays(cboRelNum.SelectedIndex).nInModeUnlatch = nTemp
+			End If
 			cboInputMode.SelectedIndex = nTemp
 			ChangeInputMode(nTemp)
 		End If

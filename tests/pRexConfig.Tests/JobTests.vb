@@ -105,11 +105,12 @@ Public Class JobTests
             Assert.Equal(0, f.cboInputMode.SelectedIndex)
             Raise(f.imgInput2, "OnClick", EventArgs.Empty)
             f.cboInputMode.SelectedIndex = 2
+            f.mnuChangeInmodeNand.PerformClick()
             f.rbLatch.Checked = True
             Assert.Equal(1, f.cboInputMode.SelectedIndex)
             Assert.Equal({True, False}, CType(RelayField(f, 0, "bInputs"), Boolean()).Take(2))
             Assert.Equal({False, True}, CType(RelayField(f, 0, "bInputsUnlatch"), Boolean()).Take(2))
-            Assert.Equal(2, RelayField(f, 0, "nInModeUnlatch"))
+            Assert.Equal(5, RelayField(f, 0, "nInModeUnlatch"))
         End Using
     End Sub
 
