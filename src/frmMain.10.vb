@@ -641,8 +641,11 @@ Err_Click:
 			nAtStartup = dlgTemp.nAtStartup
 			If bReopenSerPort = True Then OpenSerPort()
 		End If
+		dlgTemp.Dispose()
 		Exit Sub
 Err_Click: 
+		' a port closed for the change is opened again on its old number
+		If bReopenSerPort = True Then OpenSerPort()
 	End Sub
 	
 End Class

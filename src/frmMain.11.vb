@@ -76,9 +76,9 @@ Partial Public Class frmMain
     End Structure
 
     Structure SECURITY_ATTRIBUTES
-        Dim nLength As Long
-        Dim lpSecurityDescriptor As Long
-        Dim bInheritHandle As Long
+        Dim nLength As Integer
+        Dim lpSecurityDescriptor As IntPtr
+        Dim bInheritHandle As Integer
     End Structure
 
     Private Sub rbLatch_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbLatch.CheckedChanged
@@ -206,6 +206,8 @@ ErrorHandler:
         ' set up loop to read all characters
         For iLoop = 0 To StrBuff.Length - 1
 
+            ' a full buffer drops the rest of the burst
+            If (RcvWrPointer + 1) Mod 1024 = RcvRdPointer Then Exit For
             ' copy each received character into the ring buffer
             RcvBuffer(RcvWrPointer) = StrBuff.Chars(iLoop)
             ' RcvBuffer must hold at least 1024 chars, because the write pointer wraps from 1023
@@ -334,7 +336,7 @@ ErrorHandler:
 
     Private Sub txtSecs_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSecs.KeyPress
 
-        ' Mod 1 keeps the fractional part after Format has rounded the text to two decimals. For
+        ' Mod 1 keeps the fractional part after the text is rounded to two decimals. For
         ' 12.34, nSecs is 12 and nMs is 34. The conversion to Integer rounds, so a product
         ' slightly below 34 still stores 34.
         On Error GoTo ErrorHandler
@@ -368,7 +370,7 @@ ErrorHandler:
                 End If
 
                 ' formats it with 2 decimal places
-                txtSecs.Text = Format(Val(txtSecs.Text), "0.00")
+                txtSecs.Text = Val(txtSecs.Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)
 
                 ' copy txtbox value to structure
                 relRelays(cboRelNum.SelectedIndex).nSecs = Fix(Val(txtSecs.Text))
@@ -379,7 +381,7 @@ ErrorHandler:
                 relRelays(cboRelNum.SelectedIndex).UpdateCntr()
 
                 ' The seconds track bar counts hundredths, so 12.34 s sets it to 1234.
-                trbSecs.Value = Fix(Val(txtSecs.Text) * 100)
+                trbSecs.Value = CInt(Val(txtSecs.Text) * 100)
 
                 e.Handled = True
 
@@ -421,7 +423,7 @@ ErrorHandler:
         End If
 
         ' formats it with 2 decimal places
-        txtSecs.Text = Format(Val(txtSecs.Text), "0.00")
+        txtSecs.Text = Val(txtSecs.Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)
 
         ' copy txtbox value to structure
         relRelays(cboRelNum.SelectedIndex).nSecs = Fix(Val(txtSecs.Text))
@@ -431,7 +433,7 @@ ErrorHandler:
         ' updates the internal time counter
         relRelays(cboRelNum.SelectedIndex).UpdateCntr()
 
-        trbSecs.Value = Fix(Val(txtSecs.Text) * 100)
+        trbSecs.Value = CInt(Val(txtSecs.Text) * 100)
 
 ErrorHandler:
         Exit Sub
@@ -494,6 +496,9 @@ ErrorHandler:
 
                 End If
 
+                ' a save that failed keeps the form open
+                If tmpVal <> 0 Then e.Cancel = True
+
             ElseIf dlgSaver.rbCancel.Checked Then
 
                 ' set cancel flag and cancel unload
@@ -507,7 +512,7 @@ ErrorHandler:
         End If
         Exit Sub
 
-' An error while saving ends here without setting Cancel, so the form still closes.
+' Any other error ends here without setting Cancel, so the form still closes.
 ErrorHandler:
         Exit Sub
 

@@ -118,21 +118,21 @@ CloseError:
 	''' </summary>
 	Public Function COMAvailable(ByVal COMNum As Integer) As Boolean
 	    'Check to see if COM port can be opened, if it can, then port hasnt been taken
-	    Dim lHandle As Long
+	    Dim lHandle As IntPtr
         Dim lStatus As Long
         Dim Security As SECURITY_ATTRIBUTES
         Dim sCom As String
 
         ' The API expects a null-terminated name.
-        sCom = "\.\COM" & CStr(COMNum) & Chr(0)
+        sCom = "\\.\COM" & CStr(COMNum) & Chr(0)
 
         ' Access 0 only queries the device, share mode 3 allows read and write sharing, and 3
         ' (OPEN_EXISTING) makes a missing port fail rather than be created.
         lHandle = CreateFile(sCom, _
             0, _
-            3, Security, 3, 128, 0)
+            3, Security, 3, 128, IntPtr.Zero)
 
-        If lHandle = -1 Then
+        If lHandle = New IntPtr(-1) Then
             COMAvailable = False
         Else
             COMAvailable = True
@@ -891,7 +891,7 @@ exitread:
 	  
 ErrorHandler:
         ReadRelay = iError
-        Exit Function
+        GoTo exitread
     End Function
 
     

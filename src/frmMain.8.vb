@@ -871,7 +871,7 @@ TryAgain:
         GoTo EndFunction
 
 ErrHandler:									             'Error during Function execution
-        Return nReturn
+        GoTo EndFunction
 
 EndFunction:								             'Exit Function procedure
         ' Close the port only if this call opened it. A port that was already open stays open for

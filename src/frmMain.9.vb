@@ -95,7 +95,7 @@ Partial Public Class frmMain
         Return 0
 
 Handle_error:
-        sw.Close()
+        If Not sw Is Nothing Then sw.Close()
         txtStatus.Text = "Unexpected error writing file."
 
         Return -1
@@ -336,7 +336,8 @@ Handle_error:
 
         'If you've made it here, something happened
 Handle_error:
-        sw.Close()
+        If Not sw Is Nothing Then sw.Close()
+        txtStatus.Text = "Unexpected error reading file."
         Return -1
     End Function
 

@@ -309,18 +309,18 @@ Partial Public Class frmMain
 	''' </summary>
 	Public Declare Function CreateFile Lib "kernel32" Alias "CreateFileA" ( _
 	                ByVal lpFileName As String, _
-	                ByVal dwDesiredAccess As Long, _
-	                ByVal dwShareMode As Long, _
-	                ByVal lpSecurityAttributes As SECURITY_ATTRIBUTES, _
-	                ByVal dwCreationDisposition As Long, _
-	                ByVal dwFlagsAndAttributes As Long, _
-	                ByVal hTemplateFile As Long) As Long
+	                ByVal dwDesiredAccess As Integer, _
+	                ByVal dwShareMode As Integer, _
+	                ByRef lpSecurityAttributes As SECURITY_ATTRIBUTES, _
+	                ByVal dwCreationDisposition As Integer, _
+	                ByVal dwFlagsAndAttributes As Integer, _
+	                ByVal hTemplateFile As IntPtr) As IntPtr
 
 	''' <summary>
 	''' Each handle that CreateFile returns should be closed once here. Until then the file stays
 	''' open, and other access to it depends on the share flags above.
 	''' </summary>
 	Public Declare Function CloseHandle Lib "kernel32" ( _
-	                    ByVal hObject As Long) As Long
+	                    ByVal hObject As IntPtr) As Integer
 
 End Class

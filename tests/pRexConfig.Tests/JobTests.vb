@@ -92,6 +92,16 @@ Public Class JobTests
             PressEnter(f.txtSecs, "12.34")
             Assert.Equal(1234, f.trbSecs.Value)
             Assert.Equal(45L * 360000 + 1234, RelayField(f, 0, "lCntr"))
+            ' The box takes a point whatever the culture's decimal separator.
+            Dim ciUser As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                PressEnter(f.txtSecs, "7.89")
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = ciUser
+            End Try
+            Assert.Equal("7.89", f.txtSecs.Text)
+            Assert.Equal(45L * 360000 + 789, RelayField(f, 0, "lCntr"))
         End Using
     End Sub
 
@@ -239,6 +249,11 @@ Public Class JobTests
             f.cboRelMode.SelectedIndex = 4
             f.mnuFileSave.PerformClick()
             Assert.StartsWith(", Relay 12, 4, ", File.ReadAllLines(sPath)(15))
+            File.Delete(sPath)
+            Directory.CreateDirectory(sPath)
+            f.mnuFileSave.PerformClick()
+            Assert.Equal("Unexpected error writing file.", f.txtStatus.Text)
+            Directory.Delete(sPath)
         End Using
     End Sub
 
@@ -274,6 +289,19 @@ Public Class JobTests
                              End Sub)
         f.Close()
         Assert.True(f.Visible)
+        ' A save on the way out that fails keeps the window and its relays.
+        Dim sPath As String = Path.GetTempFileName()
+        CallPrivate(f, "SavePrexFile", sPath)
+        File.Delete(sPath)
+        Directory.CreateDirectory(sPath)
+        OnDialog(Of dlgSave)(Sub(dlg)
+                                 dlg.rbYes.Checked = True
+                                 dlg.Button1.PerformClick()
+                             End Sub)
+        f.Close()
+        Assert.True(f.Visible)
+        Assert.Equal("Unexpected error writing file.", f.txtStatus.Text)
+        Directory.Delete(sPath)
         f.Location = New Drawing.Point(123, 45)
         OnDialog(Of dlgOptions)(Sub(dlg)
                                     dlg.cboComPorts.SelectedIndex = 3

@@ -110,6 +110,21 @@ Public Class RuleTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ABurstLongerThanTheReceiveBufferKeepsItsStartInOrder()
+        Using f As frmMain = OpenForm()
+            Using flood As New FakeUnit(New String("a"c, 1000) & New String("b"c, 100), False)
+                CallPrivate(f, "OpenSerPort")
+                ' The whole burst arrives before the form's thread next takes it in.
+                Threading.Thread.Sleep(300)
+                Dim args As Object() = {"", "ab"}
+                Assert.Equal(0, CallPrivate(f, "GetString", args))
+                Assert.Equal(New String("a"c, 1000) & "b", args(0))
+                CallPrivate(f, "CloseSerPort")
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>A unit on a free port that greets with a text, then echoes or stays silent.</summary>
     Private Class FakeUnit
         Implements IDisposable
