@@ -1,6 +1,8 @@
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+#Region " Código generado por el Diseñador de Windows Forms "
+
     ''' <summary>
     ''' InitializeComponent must run before any control field below is used, because until then
     ''' every one of them is Nothing.
@@ -22,6 +24,8 @@ Partial Public Class frmMain
         ' window handle.
         MyBase.Dispose(disposing)
     End Sub
+
+#End Region
 
     '***Form-level variables:
     'Rcv Buffer:
