@@ -14,8 +14,8 @@ Partial Class dlgOptions
     Friend WithEvents btnOkay As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents cboComPorts As System.Windows.Forms.ComboBox
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents fraAtStartup As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSerPort As System.Windows.Forms.Label
     Friend WithEvents rbReadCurrent As System.Windows.Forms.RadioButton
     Friend WithEvents rbLoadLast As System.Windows.Forms.RadioButton
     Friend WithEvents rbLoadNew As System.Windows.Forms.RadioButton
@@ -31,12 +31,12 @@ Partial Class dlgOptions
         Me.btnOkay = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.cboComPorts = New System.Windows.Forms.ComboBox
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.fraAtStartup = New System.Windows.Forms.GroupBox
         Me.rbLoadNew = New System.Windows.Forms.RadioButton
         Me.rbLoadLast = New System.Windows.Forms.RadioButton
         Me.rbReadCurrent = New System.Windows.Forms.RadioButton
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.GroupBox1.SuspendLayout()
+        Me.lblSerPort = New System.Windows.Forms.Label
+        Me.fraAtStartup.SuspendLayout()
         Me.SuspendLayout()
         '
         'btnOkay
@@ -66,17 +66,17 @@ Partial Class dlgOptions
         Me.cboComPorts.Size = New System.Drawing.Size(74, 21)
         Me.cboComPorts.TabIndex = 2
         '
-        'GroupBox1
+        'fraAtStartup
         '
-        Me.GroupBox1.Controls.Add(Me.rbLoadNew)
-        Me.GroupBox1.Controls.Add(Me.rbLoadLast)
-        Me.GroupBox1.Controls.Add(Me.rbReadCurrent)
-        Me.GroupBox1.Location = New System.Drawing.Point(10, 54)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(215, 110)
-        Me.GroupBox1.TabIndex = 3
-        Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = "At Startup:"
+        Me.fraAtStartup.Controls.Add(Me.rbLoadNew)
+        Me.fraAtStartup.Controls.Add(Me.rbLoadLast)
+        Me.fraAtStartup.Controls.Add(Me.rbReadCurrent)
+        Me.fraAtStartup.Location = New System.Drawing.Point(10, 54)
+        Me.fraAtStartup.Name = "fraAtStartup"
+        Me.fraAtStartup.Size = New System.Drawing.Size(215, 110)
+        Me.fraAtStartup.TabIndex = 3
+        Me.fraAtStartup.TabStop = False
+        Me.fraAtStartup.Text = "At Startup:"
         '
         'rbLoadNew
         '
@@ -107,14 +107,14 @@ Partial Class dlgOptions
         Me.rbReadCurrent.Tag = "1"
         Me.rbReadCurrent.Text = "Read current pREX configuration"
         '
-        'Label1
+        'lblSerPort
         '
-        Me.Label1.Location = New System.Drawing.Point(12, 22)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(66, 15)
-        Me.Label1.TabIndex = 4
-        Me.Label1.Text = "Serial Port:"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.lblSerPort.Location = New System.Drawing.Point(12, 22)
+        Me.lblSerPort.Name = "lblSerPort"
+        Me.lblSerPort.Size = New System.Drawing.Size(66, 15)
+        Me.lblSerPort.TabIndex = 4
+        Me.lblSerPort.Text = "Serial Port:"
+        Me.lblSerPort.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'dlgOptions
         '
@@ -123,8 +123,8 @@ Partial Class dlgOptions
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(232, 238)
         Me.ControlBox = False
-        Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.lblSerPort)
+        Me.Controls.Add(Me.fraAtStartup)
         Me.Controls.Add(Me.cboComPorts)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOkay)
@@ -135,7 +135,7 @@ Partial Class dlgOptions
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Options"
-        Me.GroupBox1.ResumeLayout(False)
+        Me.fraAtStartup.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

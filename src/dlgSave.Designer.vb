@@ -11,8 +11,8 @@ Partial Class dlgSave
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnOkay As System.Windows.Forms.Button
+    Friend WithEvents fraSave As System.Windows.Forms.GroupBox
     Friend WithEvents rbYes As System.Windows.Forms.RadioButton
     Friend WithEvents rbNo As System.Windows.Forms.RadioButton
     Friend WithEvents rbCancel As System.Windows.Forms.RadioButton
@@ -25,33 +25,33 @@ Partial Class dlgSave
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Button1 = New System.Windows.Forms.Button
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.btnOkay = New System.Windows.Forms.Button
+        Me.fraSave = New System.Windows.Forms.GroupBox
         Me.rbYes = New System.Windows.Forms.RadioButton
         Me.rbNo = New System.Windows.Forms.RadioButton
         Me.rbCancel = New System.Windows.Forms.RadioButton
-        Me.GroupBox1.SuspendLayout()
+        Me.fraSave.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Button1
+        'btnOkay
         '
-        Me.Button1.Location = New System.Drawing.Point(103, 153)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(87, 28)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "OK"
+        Me.btnOkay.Location = New System.Drawing.Point(103, 153)
+        Me.btnOkay.Name = "btnOkay"
+        Me.btnOkay.Size = New System.Drawing.Size(87, 28)
+        Me.btnOkay.TabIndex = 0
+        Me.btnOkay.Text = "OK"
         '
-        'GroupBox1
+        'fraSave
         '
-        Me.GroupBox1.Controls.Add(Me.rbCancel)
-        Me.GroupBox1.Controls.Add(Me.rbNo)
-        Me.GroupBox1.Controls.Add(Me.rbYes)
-        Me.GroupBox1.Location = New System.Drawing.Point(10, 16)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(278, 120)
-        Me.GroupBox1.TabIndex = 1
-        Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = "Would you like to save your work before exiting?"
+        Me.fraSave.Controls.Add(Me.rbCancel)
+        Me.fraSave.Controls.Add(Me.rbNo)
+        Me.fraSave.Controls.Add(Me.rbYes)
+        Me.fraSave.Location = New System.Drawing.Point(10, 16)
+        Me.fraSave.Name = "fraSave"
+        Me.fraSave.Size = New System.Drawing.Size(278, 120)
+        Me.fraSave.TabIndex = 1
+        Me.fraSave.TabStop = False
+        Me.fraSave.Text = "Would you like to save your work before exiting?"
         '
         'rbYes
         '
@@ -80,11 +80,11 @@ Partial Class dlgSave
         '
         'dlgSave
         '
-        Me.AcceptButton = Me.Button1
+        Me.AcceptButton = Me.btnOkay
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(298, 195)
-        Me.Controls.Add(Me.GroupBox1)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.fraSave)
+        Me.Controls.Add(Me.btnOkay)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -92,7 +92,7 @@ Partial Class dlgSave
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Exit"
-        Me.GroupBox1.ResumeLayout(False)
+        Me.fraSave.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -168,10 +168,10 @@ Partial Public Class frmMain
         Me.mnuClearRelay15 = New System.Windows.Forms.MenuItem
         Me.mnuClearRelay16 = New System.Windows.Forms.MenuItem
         Me.mnuClearAll = New System.Windows.Forms.MenuItem
-        Me.MenuItem22 = New System.Windows.Forms.MenuItem
+        Me.mnuEditSep = New System.Windows.Forms.MenuItem
         Me.MenuOptions = New System.Windows.Forms.MenuItem
         Me.mnuHelp = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuTest = New System.Windows.Forms.MenuItem
         Me.mnuTestMonitor = New System.Windows.Forms.MenuItem
         Me.imgLogicGate = New System.Windows.Forms.PictureBox
         Me.lblRelMode = New System.Windows.Forms.Label
@@ -754,7 +754,7 @@ Partial Public Class frmMain
         '
         'mnuMain
         '
-        Me.mnuMain.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuEdit, Me.mnuHelp, Me.MenuItem2})
+        Me.mnuMain.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuEdit, Me.mnuHelp, Me.mnuTest})
         '
         'mnuFile
         '
@@ -804,7 +804,7 @@ Partial Public Class frmMain
         'mnuEdit
         '
         Me.mnuEdit.Index = 1
-        Me.mnuEdit.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuEditChange, Me.mnuRead, Me.mnuProg, Me.mnuClear, Me.MenuItem22, Me.MenuOptions})
+        Me.mnuEdit.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuEditChange, Me.mnuRead, Me.mnuProg, Me.mnuClear, Me.mnuEditSep, Me.MenuOptions})
         Me.mnuEdit.Text = "&Edit"
         '
         'mnuEditChange
@@ -1450,10 +1450,10 @@ Partial Public Class frmMain
         Me.mnuClearAll.Shortcut = System.Windows.Forms.Shortcut.CtrlDel
         Me.mnuClearAll.Text = "&All"
         '
-        'MenuItem22
+        'mnuEditSep
         '
-        Me.MenuItem22.Index = 4
-        Me.MenuItem22.Text = "-"
+        Me.mnuEditSep.Index = 4
+        Me.mnuEditSep.Text = "-"
         '
         'MenuOptions
         '
@@ -1465,12 +1465,12 @@ Partial Public Class frmMain
         Me.mnuHelp.Index = 2
         Me.mnuHelp.Text = "&Help"
         '
-        'MenuItem2
+        'mnuTest
         '
-        Me.MenuItem2.Index = 3
-        Me.MenuItem2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuTestMonitor})
-        Me.MenuItem2.Text = "&Test"
-        Me.MenuItem2.Visible = False
+        Me.mnuTest.Index = 3
+        Me.mnuTest.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuTestMonitor})
+        Me.mnuTest.Text = "&Test"
+        Me.mnuTest.Visible = False
         '
         'mnuTestMonitor
         '

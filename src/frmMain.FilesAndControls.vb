@@ -19,10 +19,10 @@ Partial Public Class frmMain
     Private Function SavePrexFile(ByRef sPath As String)
         On Error GoTo Handle_error
 
-        Dim objLastFile As RegistryKey
+        Dim rkSettings As RegistryKey
         Dim nRelNum As Int32
         Dim nInputNum As Int32
-        Dim sLastFile As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
+        Dim sAppKey As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
         Dim sLineToPrint As String
 
         Dim sw As StreamWriter = New StreamWriter(sPath)
@@ -74,17 +74,17 @@ Partial Public Class frmMain
         sw.Close()
 
         'Save to registry the location of the current pRex file as the last opened
-        objLastFile = Registry.CurrentUser.OpenSubKey(sLastFile, True)
+        rkSettings = Registry.CurrentUser.OpenSubKey(sAppKey, True)
 
         'If key doesnt exist, create it
-        If objLastFile Is Nothing Then
-            objLastFile = Registry.CurrentUser.CreateSubKey(sLastFile)
+        If rkSettings Is Nothing Then
+            rkSettings = Registry.CurrentUser.CreateSubKey(sAppKey)
         End If
 
         'Save registry values
-        If Not objLastFile Is Nothing Then
-            objLastFile.SetValue("Last File", sPath)
-            objLastFile.Close()
+        If Not rkSettings Is Nothing Then
+            rkSettings.SetValue("Last File", sPath)
+            rkSettings.Close()
         End If
 
         Me.Text = "pRex Configuration Manager - " & sPath
@@ -145,61 +145,61 @@ Handle_error:
         Dim nRelMode As Int32
         Dim sLine As String
         Dim nMarkerPos As Int32
-        Dim parent As Int32
+        Dim nPos As Int32
         Dim sChar As String
-        Dim sLastFile As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
-        Dim objLastFile As RegistryKey
+        Dim sAppKey As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
+        Dim rkSettings As RegistryKey
         Dim sCntr As String = ""
         Dim sLine2Compare As String = ""
 
-        Dim sw As StreamReader
+        Dim sr As StreamReader
 
         For nRelNum = 0 To 16
             objRelay(nRelNum) = New Relay(12)
         Next nRelNum
 
-        sw = New StreamReader(sPath)
+        sr = New StreamReader(sPath)
 
         'Check the header of the file
-        sLine = sw.ReadLine()
+        sLine = sr.ReadLine()
         ' Header lines are compared exactly, trailing comma included, so the file must start with
         ' the four lines SavePrexFile writes. Return codes 1-4 say which header line failed, 5-7 a
         ' relay line, -1 a runtime error and 0 success.
         If sLine.Equals(FILE_HEADER_LINE1) = False Then
             txtStatus.Text = "Incorrect file format"
             OpenPrexFile = 1
-            sw.Close()
+            sr.Close()
             Exit Function
         End If
 
-        sLine = sw.ReadLine()
+        sLine = sr.ReadLine()
         If sLine.Equals(FILE_HEADER_LINE2) = False Then
             txtStatus.Text = "Incorrect file format"
             OpenPrexFile = 2
-            sw.Close()
+            sr.Close()
             Exit Function
         End If
 
-        sLine = sw.ReadLine()
+        sLine = sr.ReadLine()
         ' The date line only has to contain DATE_LINE. The timestamp is shown in the status box
         ' but never parsed.
         nMarkerPos = InStr(sLine, DATE_LINE)
         If nMarkerPos = 0 Then
             txtStatus.Text = "Incorrect file format"
             OpenPrexFile = 3
-            sw.Close()
+            sr.Close()
             Exit Function
         End If
 
         txtStatus.Text = sLine & vbNewLine
 
-        sLine = sw.ReadLine()
+        sLine = sr.ReadLine()
         sLine2Compare = COLUMN_HEADER
 
         If sLine.Equals(sLine2Compare) = False Then
             txtStatus.Text = "Incorrect file format"
             OpenPrexFile = 4
-            sw.Close()
+            sr.Close()
             Exit Function
         End If
 
@@ -208,7 +208,7 @@ Handle_error:
         'Name should always be formed as follows:
         'relay, mode, input mode, latch input config, counter, pc-control
         For nRelNum = 0 To 15
-            sLine = sw.ReadLine
+            sLine = sr.ReadLine
 
             sLine2Compare = "Relay " & Format((nRelNum + 1), "") & ", "
             ' Relay lines must come in order 1 to 16, because line N is checked for "Relay N".
@@ -217,25 +217,25 @@ Handle_error:
             If nMarkerPos = 0 Then
                 txtStatus.Text = "Incorrect file format"
                 OpenPrexFile = 5
-                sw.Close()
+                sr.Close()
                 Exit Function
             End If
 
-            'Position parent to read next character past the text above in sLine2Compare
-            parent = (nMarkerPos + sLine2Compare.Length - 1)
+            'Position nPos to read next character past the text above in sLine2Compare
+            nPos = (nMarkerPos + sLine2Compare.Length - 1)
 
             'Get relay mode and input mode
-            objRelay(nRelNum).nRelMode = Val(sLine.Chars(parent))
-            parent += 3
-            objRelay(nRelNum).nInMode = Val(sLine.Chars(parent))
+            objRelay(nRelNum).nRelMode = Val(sLine.Chars(nPos))
+            nPos += 3
+            objRelay(nRelNum).nInMode = Val(sLine.Chars(nPos))
 
             'Now get the latch input config.
-            parent += 7
+            nPos += 7
 
             ' The +7 above skips ", BIN ". The bits are stored most significant first, so the
             ' first character is input 12 (index 11). "000000000001" sets only bInputs(0).
             For ii = 11 To 0 Step -1
-                sChar = sLine.Chars(parent)
+                sChar = sLine.Chars(nPos)
                 If sChar = CStr(0) Then
                     objRelay(nRelNum).bInputs(ii) = False
                 ElseIf sChar = CStr(1) Then
@@ -243,23 +243,23 @@ Handle_error:
                 Else
                     txtStatus.Text = "Incorrect file format"
                     OpenPrexFile = 6
-                    sw.Close()
+                    sr.Close()
                     Exit Function
                 End If
-                parent += 1
+                nPos += 1
             Next ii
 
             'Now get the in-mode when unlatched
-            parent += 2
+            nPos += 2
             ' The +2 above skips the ", " after the twelve bits, which gives index 35 for relay 1.
-            objRelay(nRelNum).nInModeUnlatch = Val(sLine.Chars(parent))
+            objRelay(nRelNum).nInModeUnlatch = Val(sLine.Chars(nPos))
 
             'Now get the unlatch input config.
-            parent += 7
+            nPos += 7
 
             ' Same bit order as the latch map. The +7 above skips ", BIN ".
             For ii = 11 To 0 Step -1
-                sChar = sLine.Chars(parent)
+                sChar = sLine.Chars(nPos)
                 If sChar = CStr(0) Then
                     objRelay(nRelNum).bInputsUnlatch(ii) = False
                 ElseIf sChar = CStr(1) Then
@@ -267,13 +267,13 @@ Handle_error:
                 Else
                     txtStatus.Text = "Incorrect file format"
                     OpenPrexFile = 6
-                    sw.Close()
+                    sr.Close()
                     Exit Function
                 End If
-                parent += 1
+                nPos += 1
             Next ii
             'Counter value is always 24bits
-            parent += 6
+            nPos += 6
             ' The +6 above skips ", HEX ". The "&H" prefix makes Val read the digits as
             ' hexadecimal, so "00012C" gives 300. Exactly six digits are taken, matching "X6" on
             ' save, so the counter has to fit in 24 bits (at most FFFFFF) for the two sides to
@@ -281,17 +281,17 @@ Handle_error:
             sCntr = "&H"
 
             For ii = 0 To 5
-                sCntr = sCntr & sLine.Chars(parent)
-                parent += 1
+                sCntr = sCntr & sLine.Chars(nPos)
+                nPos += 1
             Next ii
 
             objRelay(nRelNum).lCntr = CLng(Val(sCntr))
             objRelay(nRelNum).UpdateTime()
 
             ' Skips ", " to the PC-control digit, at index 68 for relay 1.
-            parent += 2
+            nPos += 2
             'Get PC control boolean
-            sChar = sLine.Chars(parent)
+            sChar = sLine.Chars(nPos)
             If sChar = CStr(0) Then
                 objRelay(nRelNum).bPCControl = False
             ElseIf sChar = CStr(1) Then
@@ -299,7 +299,7 @@ Handle_error:
             Else
                 txtStatus.Text = "Incorrect file format"
                 OpenPrexFile = 7
-                sw.Close()
+                sr.Close()
                 Exit Function
             End If
 
@@ -312,20 +312,20 @@ Handle_error:
 
         ' Redraws the controls for the selected relay now that its data has been replaced.
         ChangeRelayNum(CShort(cboRelNum.SelectedIndex))
-        sw.Close()
+        sr.Close()
 
         'Save to registry the location of the current pRex file as the last opened
-        objLastFile = Registry.CurrentUser.OpenSubKey(sLastFile, True)
+        rkSettings = Registry.CurrentUser.OpenSubKey(sAppKey, True)
 
         'If key doesnt exist, create it
-        If objLastFile Is Nothing Then
-            objLastFile = Registry.CurrentUser.CreateSubKey(sLastFile)
+        If rkSettings Is Nothing Then
+            rkSettings = Registry.CurrentUser.CreateSubKey(sAppKey)
         End If
 
         'Save registry values
-        If Not objLastFile Is Nothing Then
-            objLastFile.SetValue("Last File", sPath)
-            objLastFile.Close()
+        If Not rkSettings Is Nothing Then
+            rkSettings.SetValue("Last File", sPath)
+            rkSettings.Close()
         End If
 
         Me.Text = "pRex Configuration Manager - " & sPath
@@ -336,7 +336,7 @@ Handle_error:
 
         'If you've made it here, something happened
 Handle_error:
-        If Not sw Is Nothing Then sw.Close()
+        If Not sr Is Nothing Then sr.Close()
         txtStatus.Text = "Unexpected error reading file."
         Return -1
     End Function
@@ -570,11 +570,11 @@ Handle_error:
         Dim bPortIsOpen As Boolean
         Dim bFirstChar As Boolean
         Dim nErr As Int32
-        Dim sUserNumber As String
+        Dim sReply As String
         Dim nNumValue As Int32
 
-        ' A negative result means nothing is sent. A result of 0 sets bPortIsOpen, so L1 leaves
-        ' the port open. A positive result makes L1 close the port afterwards.
+        ' A negative result means nothing is sent. A result of 0 sets bPortIsOpen, so ClosePort
+        ' leaves the port open. A positive result makes ClosePort close the port afterwards.
         nNumValue = OpenSerPort()
         If nNumValue < 0 Then
             Exit Sub
@@ -603,47 +603,47 @@ Handle_error:
                     End If
 
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue > 0 Then
                         Select Case nNumValue
                             Case 1
-                                GoTo L1
+                                GoTo ClosePort
                             Case 2
                                 bFirstChar = False
                                 GoTo TryChangeModeMode
                             Case 3
-                                GoTo L1
+                                GoTo ClosePort
                             Case Else
                                 bFirstChar = False
                                 GoTo TryChangeModeMode
                         End Select
                     End If
                     'Get the relay number
-                    sUserNumber = ""
-                    nNumValue = GetString(sUserNumber, "number (1-16): ")
+                    sReply = ""
+                    nNumValue = GetString(sReply, "number (1-16): ")
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue = 1 Then
                         'User pressed escape
-                        GoTo L1
+                        GoTo ClosePort
                     End If
                     nNumValue = SendString(Format((cboRelNum.SelectedIndex + 1), ""), True)
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue > 0 Then
                         Select Case nNumValue
                             Case 1
                                 'error
-                                GoTo L1
+                                GoTo ClosePort
                             Case 2
                                 'error
-                                GoTo L1
+                                GoTo ClosePort
                             Case 3
                                 bFirstChar = False
                                 GoTo TryChangeModeMode
                             Case 4
                                 'error
-                                GoTo L1
+                                GoTo ClosePort
                             Case Else
                                 'error
                                 bFirstChar = False
@@ -654,16 +654,16 @@ Handle_error:
                     'Press enter
                     nNumValue = SendChar(vbCr, False)
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue > 0 Then
                         Select Case nNumValue
                             Case 1
-                                GoTo L1
+                                GoTo ClosePort
                             Case 2
                                 bFirstChar = False
                                 GoTo TryChangeModeMode
                             Case 3
-                                GoTo L1
+                                GoTo ClosePort
                             Case Else
                                 bFirstChar = False
                                 GoTo TryChangeModeMode
@@ -683,7 +683,7 @@ TryChangeModeMode:
             End If
 
             ' bPCControl and the button states change only when the loop leaves by Exit Do. Every
-            ' GoTo L1 skips them.
+            ' GoTo ClosePort skips them.
             bFirstChar = True
 
             btnMoment.Enabled = True
@@ -704,47 +704,47 @@ TryChangeModeMode:
                     End If
 
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue > 0 Then
                         Select Case nNumValue
                             Case 1
-                                GoTo L1
+                                GoTo ClosePort
                             Case 2
                                 bFirstChar = False
                                 GoTo TryChangeModeMode2
                             Case 3
-                                GoTo L1
+                                GoTo ClosePort
                             Case Else
                                 bFirstChar = False
                                 GoTo TryChangeModeMode2
                         End Select
                     End If
                     'Get the relay number
-                    sUserNumber = ""
-                    nNumValue = GetString(sUserNumber, "number (1-16): ")
+                    sReply = ""
+                    nNumValue = GetString(sReply, "number (1-16): ")
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue = 1 Then
                         'User pressed escape
-                        GoTo L1
+                        GoTo ClosePort
                     End If
                     nNumValue = SendString(Format((cboRelNum.SelectedIndex + 1), ""), True)
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue > 0 Then
                         Select Case nNumValue
                             Case 1
                                 'error
-                                GoTo L1
+                                GoTo ClosePort
                             Case 2
                                 'error
-                                GoTo L1
+                                GoTo ClosePort
                             Case 3
                                 bFirstChar = False
                                 GoTo TryChangeModeMode2
                             Case 4
                                 'error
-                                GoTo L1
+                                GoTo ClosePort
                             Case Else
                                 'error
                                 bFirstChar = False
@@ -755,16 +755,16 @@ TryChangeModeMode:
                     'Press enter
                     nNumValue = SendChar(vbCr, False)
                     If nNumValue < 0 Then
-                        GoTo L1
+                        GoTo ClosePort
                     ElseIf nNumValue > 0 Then
                         Select Case nNumValue
                             Case 1
-                                GoTo L1
+                                GoTo ClosePort
                             Case 2
                                 bFirstChar = False
                                 GoTo TryChangeModeMode2
                             Case 3
-                                GoTo L1
+                                GoTo ClosePort
                             Case Else
                                 bFirstChar = False
                                 GoTo TryChangeModeMode2
@@ -791,7 +791,7 @@ TryChangeModeMode2:
         End If
 
 ' Failure paths also come here, so a port opened by this handler is closed again.
-L1:
+ClosePort:
         If bPortIsOpen = False Then
             nNumValue = CloseSerPort()
         End If
@@ -818,7 +818,7 @@ Handle_error:
         Dim bPortIsOpen As Boolean
         Dim bFirstChar As Boolean
         Dim nErr As Int32
-        Dim sUserNumber As String
+        Dim sReply As String
         Dim nNumValue As Int32
 
         nNumValue = OpenSerPort()
@@ -832,7 +832,7 @@ Handle_error:
         End If
 
         ' Sends nothing unless the selected relay is PC-controlled, and the port is still closed
-        ' at L1. Same retry pattern as the PC-control switch, with "m" in place of "c".
+        ' at ClosePort. Same retry pattern as the PC-control switch, with "m" in place of "c".
         Do
             'Send Pulse command
             'Change from monitor mode to PC-Control mode
@@ -852,18 +852,18 @@ Handle_error:
             End If
 
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue > 0 Then
                 Select Case nNumValue
                     Case 1
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 2
                         bFirstChar = False
                         GoTo TryChangeModeMode
                     Case 3
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case Else
                         bFirstChar = False
@@ -871,36 +871,36 @@ Handle_error:
                 End Select
             End If
             'Get the relay number
-            sUserNumber = ""
-            nNumValue = GetString(sUserNumber, "number (1-16): ")
+            sReply = ""
+            nNumValue = GetString(sReply, "number (1-16): ")
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue = 1 Then
                 'User pressed escape
-                'L1
+                'ClosePort
                 Exit Do
             End If
             nNumValue = SendString(Format((cboRelNum.SelectedIndex + 1), ""), True)
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue > 0 Then
                 Select Case nNumValue
                     Case 1
                         'error
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 2
                         'error
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 3
                         bFirstChar = False
                         GoTo TryChangeModeMode
                     Case 4
                         'error
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case Else
                         'error
@@ -912,18 +912,18 @@ Handle_error:
             'Press enter
             nNumValue = SendChar(vbCr, False)
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue > 0 Then
                 Select Case nNumValue
                     Case 1
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 2
                         bFirstChar = False
                         GoTo TryChangeModeMode
                     Case 3
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case Else
                         bFirstChar = False
@@ -935,7 +935,7 @@ Handle_error:
 TryChangeModeMode:
         Loop
 
-L1:
+ClosePort:
         If bPortIsOpen = False Then
             nNumValue = CloseSerPort()
         End If
@@ -951,7 +951,7 @@ Handle_error:
         Dim bPortIsOpen As Boolean
         Dim bFirstChar As Boolean
         Dim nErr As Int32
-        Dim sUserNumber As String
+        Dim sReply As String
         Dim nNumValue As Int32
 
         nNumValue = OpenSerPort()
@@ -983,18 +983,18 @@ Handle_error:
             End If
 
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue > 0 Then
                 Select Case nNumValue
                     Case 1
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 2
                         bFirstChar = False
                         GoTo TryChangeModeMode
                     Case 3
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case Else
                         bFirstChar = False
@@ -1002,36 +1002,36 @@ Handle_error:
                 End Select
             End If
             'Get the relay number
-            sUserNumber = ""
-            nNumValue = GetString(sUserNumber, "number (1-16): ")
+            sReply = ""
+            nNumValue = GetString(sReply, "number (1-16): ")
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue = 1 Then
                 'User pressed escape
-                'L1
+                'ClosePort
                 Exit Do
             End If
             nNumValue = SendString(Format((cboRelNum.SelectedIndex + 1), ""), True)
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue > 0 Then
                 Select Case nNumValue
                     Case 1
                         'error
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 2
                         'error
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 3
                         bFirstChar = False
                         GoTo TryChangeModeMode
                     Case 4
                         'error
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case Else
                         'error
@@ -1043,18 +1043,18 @@ Handle_error:
             'Press enter
             nNumValue = SendChar(vbCr, False)
             If nNumValue < 0 Then
-                'L1
+                'ClosePort
                 Exit Do
             ElseIf nNumValue > 0 Then
                 Select Case nNumValue
                     Case 1
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case 2
                         bFirstChar = False
                         GoTo TryChangeModeMode
                     Case 3
-                        'L1
+                        'ClosePort
                         Exit Do
                     Case Else
                         bFirstChar = False
@@ -1066,7 +1066,7 @@ Handle_error:
 TryChangeModeMode:
         Loop
 
-L1:
+ClosePort:
         If bPortIsOpen = False Then
             nNumValue = CloseSerPort()
         End If

@@ -5,18 +5,18 @@ Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 #Region " File Menu Events "
 	Private Sub mnuFileSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileSave.Click
-		Const GUTS_KEY_NAME As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
-		Dim cKey As RegistryKey
+		Const cAppKey As String = "Software\\SolleZo\\pRex Configuration Manager\\1.0"
+		Dim rkSettings As RegistryKey
 		Dim sLastFile As String
 		Dim nReturn As Integer
 		' Any error ends the handler silently, with no message to the user.
 		On Error GoTo Err_Click
 		' The last file path is read from the current user's registry hive. If the key is absent,
 		' sLastFile is never assigned.
-		cKey = Registry.CurrentUser.OpenSubKey(GUTS_KEY_NAME)
-		If cKey Is Nothing = False Then
-			sLastFile = cKey.GetValue("Last File", "")
-			cKey.Close()
+		rkSettings = Registry.CurrentUser.OpenSubKey(cAppKey)
+		If rkSettings Is Nothing = False Then
+			sLastFile = rkSettings.GetValue("Last File", "")
+			rkSettings.Close()
 		End If
 		' Once the settings have been saved, Save writes straight to the remembered path and does
 		' not show the dialog again.
@@ -40,10 +40,10 @@ Err_Click:
 	''' </summary>
 	Private Sub mnuFileNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileNew.Click
 		On Error GoTo Err_Click
-		Dim myCounter As Integer
-		For myCounter = 0 To 15
-			ClearRelay(myCounter)
-		Next myCounter
+		Dim nRelNum As Integer
+		For nRelNum = 0 To 15
+			ClearRelay(nRelNum)
+		Next nRelNum
 		' Save is disabled and the saved flag is cleared so that the cleared settings are not
 		' written over the last file.
 		mnuFileSave.Enabled = False
@@ -66,49 +66,49 @@ Err_Click:
 	''' relay stays checked and marked as the default.
 	''' </summary>
 	Private Sub mnuEditChangeNum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditChangeNum16.Click, mnuEditChangeNum15.Click, mnuEditChangeNum14.Click, mnuEditChangeNum13.Click, mnuEditChangeNum12.Click, mnuEditChangeNum11.Click, mnuEditChangeNum10.Click, mnuEditChangeNum9.Click, mnuEditChangeNum8.Click, mnuEditChangeNum7.Click, mnuEditChangeNum6.Click, mnuEditChangeNum5.Click, mnuEditChangeNum4.Click, mnuEditChangeNum3.Click, mnuEditChangeNum2.Click, mnuEditChangeNum1.Click
-		Dim nTemp As Integer
+		Dim nRelNum As Integer
 		On Error GoTo Err_Click
-		nTemp = cboRelNum.SelectedIndex
+		nRelNum = cboRelNum.SelectedIndex
 		' The sender is typed as Object, so reading Text relies on late binding, which Option
 		' Strict Off allows. Captions must match exactly, including the & access-key marker. An
-		' unmatched caption leaves nTemp at the current index, so nothing changes.
+		' unmatched caption leaves nRelNum at the current index, so nothing changes.
 		Select Case sender.Text
 			Case "Relay &1"
-				nTemp = 0
+				nRelNum = 0
 			Case "Relay &2"
-				nTemp = 1
+				nRelNum = 1
 			Case "Relay &3"
-				nTemp = 2
+				nRelNum = 2
 			Case "Relay &4"
-				nTemp = 3
+				nRelNum = 3
 			Case "Relay &5"
-				nTemp = 4
+				nRelNum = 4
 			Case "Relay &6"
-				nTemp = 5
+				nRelNum = 5
 			Case "Relay &7"
-				nTemp = 6
+				nRelNum = 6
 			Case "Relay &8"
-				nTemp = 7
+				nRelNum = 7
 			Case "Relay &9"
-				nTemp = 8
+				nRelNum = 8
 			Case "Relay 1&0"
-				nTemp = 9
+				nRelNum = 9
 			Case "&Relay 11"
-				nTemp = 10
+				nRelNum = 10
 			Case "R&elay 12"
-				nTemp = 11
+				nRelNum = 11
 			Case "Re&lay 13"
-				nTemp = 12
+				nRelNum = 12
 			Case "Rel&ay 14"
-				nTemp = 13
+				nRelNum = 13
 			Case "Rela&y 15"
-				nTemp = 14
+				nRelNum = 14
 			Case "Relay& 16"
-				nTemp = 15
+				nRelNum = 15
 		End Select
 		' Choosing the relay that is already selected does nothing, so the checkmarks are only
 		' moved on a real change.
-		If nTemp <> cboRelNum.SelectedIndex Then
+		If nRelNum <> cboRelNum.SelectedIndex Then
 			Select Case cboRelNum.SelectedIndex
 				Case 0
 					mnuEditChangeNum1.Checked = False
@@ -159,7 +159,7 @@ Err_Click:
 					mnuEditChangeNum16.Checked = False
 					mnuEditChangeNum16.DefaultItem = False
 			End Select
-			Select Case nTemp
+			Select Case nRelNum
 				Case 0
 					mnuEditChangeNum1.Checked = True
 					mnuEditChangeNum1.DefaultItem = True
@@ -211,8 +211,8 @@ Err_Click:
 			End Select
 			' The combo box and ChangeRelayNum are updated only after the menu checkmarks have
 			' been moved.
-			cboRelNum.SelectedIndex = nTemp
-			ChangeRelayNum(nTemp)
+			cboRelNum.SelectedIndex = nRelNum
+			ChangeRelayNum(nRelNum)
 		End If
 		Exit Sub
 ' Unlike the other handlers here, a failure is reported in the status box.
@@ -221,34 +221,34 @@ Err_Click:
 	End Sub
 	
 	Private Sub mnuEditChangeMode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditChangeModeLatch.Click, mnuEditChangeModeDeb.Click, mnuEditChangeModeMax.Click, mnuEditChangeModeMin.Click, mnuEditChangeModePs.Click, mnuEditChangeModeEe.Click, mnuEditChangeModeTe.Click, mnuEditChangeModeLe.Click, mnuEditChangeModeTog.Click, mnuEditChangeModeMom.Click
-		Dim nTemp As Integer
+		Dim nRelMode As Integer
 		On Error GoTo Err_Click
-		nTemp = cboRelMode.SelectedIndex
+		nRelMode = cboRelMode.SelectedIndex
 		' Modes 0 to 9 must stay in the same order as the items in cboRelMode, because the index
 		' is both stored and used to select the item.
 		Select Case sender.Text
 			Case "&Momentary"
-				nTemp = 0
+				nRelMode = 0
 			Case "&Toggle"
-				nTemp = 1
+				nRelMode = 1
 			Case "&Leading-Edge"
-				nTemp = 2
+				nRelMode = 2
 			Case "T&railing-Edge"
-				nTemp = 3
+				nRelMode = 3
 			Case "&Either-Edge"
-				nTemp = 4
+				nRelMode = 4
 			Case "&Pulse-Stretch"
-				nTemp = 5
+				nRelMode = 5
 			Case "Mi&n-Time"
-				nTemp = 6
+				nRelMode = 6
 			Case "Ma&x-Time"
-				nTemp = 7
+				nRelMode = 7
 			Case "&Debounce"
-				nTemp = 8
+				nRelMode = 8
 			Case "L&atching"
-				nTemp = 9
+				nRelMode = 9
 		End Select
-		If nTemp <> cboRelMode.SelectedIndex Then
+		If nRelMode <> cboRelMode.SelectedIndex Then
 			Select Case cboRelMode.SelectedIndex
 				Case 0
 					mnuEditChangeModeMom.Checked = False
@@ -281,7 +281,7 @@ Err_Click:
 					mnuEditChangeModeLatch.Checked = False
 					mnuEditChangeModeLatch.DefaultItem = False
 			End Select
-			Select Case nTemp
+			Select Case nRelMode
 				Case 0
 					mnuEditChangeModeMom.Checked = True
 					mnuEditChangeModeMom.DefaultItem = True
@@ -315,38 +315,38 @@ Err_Click:
 			End Select
 			' The new mode is stored in the currently selected relay's record before the combo box
 			' and ChangeRelayMode see it.
-			relRelays(cboRelNum.SelectedIndex).nRelMode = nTemp
-			cboRelMode.SelectedIndex = nTemp
-			ChangeRelayMode(nTemp)
+			relRelays(cboRelNum.SelectedIndex).nRelMode = nRelMode
+			cboRelMode.SelectedIndex = nRelMode
+			ChangeRelayMode(nRelMode)
 		End If
 		Exit Sub
 Err_Click: 
 	End Sub
 	
 	Private Sub mnuChangeInmode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeInmodeNil.Click, mnuChangeInmodeNxor.Click, mnuChangeInmodeNand.Click, mnuChangeInmodeNor.Click, mnuChangeInmodeIl.Click, mnuChangeInmodeXor.Click, mnuChangeInmodeAnd.Click, mnuChangeInmodeOr.Click
-		Dim nTemp As Integer
+		Dim nInMode As Integer
 		On Error GoTo Err_Click
-		nTemp = cboInputMode.SelectedIndex
+		nInMode = cboInputMode.SelectedIndex
 		' Input logic 0 to 7 must follow the item order of cboInputMode.
 		Select Case sender.Text
 			Case "&OR"
-				nTemp = 0
+				nInMode = 0
 			Case "&AND"
-				nTemp = 1
+				nInMode = 1
 			Case "&XOR"
-				nTemp = 2
+				nInMode = 2
 			Case "&IL"
-				nTemp = 3
+				nInMode = 3
 			Case "&NOR"
-				nTemp = 4
+				nInMode = 4
 			Case "NAN&D"
-				nTemp = 5
+				nInMode = 5
 			Case "NXO&R"
-				nTemp = 6
+				nInMode = 6
 			Case "NI&L"
-				nTemp = 7
+				nInMode = 7
 		End Select
-		If nTemp <> cboInputMode.SelectedIndex Then
+		If nInMode <> cboInputMode.SelectedIndex Then
 			Select Case cboInputMode.SelectedIndex
 				Case 0
 					mnuChangeInmodeOr.Checked = False
@@ -373,7 +373,7 @@ Err_Click:
 					mnuChangeInmodeNil.Checked = False
 					mnuChangeInmodeNil.DefaultItem = False
 			End Select
-			Select Case nTemp
+			Select Case nInMode
 				Case 0
 					mnuChangeInmodeOr.Checked = True
 					mnuChangeInmodeOr.DefaultItem = True
@@ -402,79 +402,79 @@ Err_Click:
 			' The value is written to the record of the relay currently selected in cboRelNum: to
 			' nInModeUnlatch while it shows its unlatch settings, otherwise to nInMode.
 			If relRelays(cboRelNum.SelectedIndex).bIsAtUnlatch = False Then
-				relRelays(cboRelNum.SelectedIndex).nInMode = nTemp
+				relRelays(cboRelNum.SelectedIndex).nInMode = nInMode
 			Else
-				relRelays(cboRelNum.SelectedIndex).nInModeUnlatch = nTemp
+				relRelays(cboRelNum.SelectedIndex).nInModeUnlatch = nInMode
 			End If
-			cboInputMode.SelectedIndex = nTemp
-			ChangeInputMode(nTemp)
+			cboInputMode.SelectedIndex = nInMode
+			ChangeInputMode(nInMode)
 		End If
 		Exit Sub
 Err_Click: 
 	End Sub
 	
 	Private Sub mnuReadRelay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuReadRelay16.Click, mnuReadRelay15.Click, mnuReadRelay14.Click, mnuReadRelay13.Click, mnuReadRelay12.Click, mnuReadRelay11.Click, mnuReadRelay10.Click, mnuReadRelay9.Click, mnuReadRelay8.Click, mnuReadRelay7.Click, mnuReadRelay6.Click, mnuReadRelay5.Click, mnuReadRelay4.Click, mnuReadRelay3.Click, mnuReadRelay2.Click, mnuReadRelay1.Click
-		Dim nTemp As Integer
+		Dim nRelNum As Integer
 		On Error GoTo Err_Click
-		nTemp = cboRelNum.SelectedIndex
+		nRelNum = cboRelNum.SelectedIndex
 		' Relays 11 to 16 have no access-key marker in these captions. The strings here must match
 		' the menu text exactly.
 		Select Case sender.Text
 			Case "&1"
-				nTemp = 0
+				nRelNum = 0
 			Case "&2"
-				nTemp = 1
+				nRelNum = 1
 			Case "&3"
-				nTemp = 2
+				nRelNum = 2
 			Case "&4"
-				nTemp = 3
+				nRelNum = 3
 			Case "&5"
-				nTemp = 4
+				nRelNum = 4
 			Case "&6"
-				nTemp = 5
+				nRelNum = 5
 			Case "&7"
-				nTemp = 6
+				nRelNum = 6
 			Case "&8"
-				nTemp = 7
+				nRelNum = 7
 			Case "&9"
-				nTemp = 8
+				nRelNum = 8
 			Case "1&0"
-				nTemp = 9
+				nRelNum = 9
 			Case "11"
-				nTemp = 10
+				nRelNum = 10
 			Case "12"
-				nTemp = 11
+				nRelNum = 11
 			Case "13"
-				nTemp = 12
+				nRelNum = 12
 			Case "14"
-				nTemp = 13
+				nRelNum = 13
 			Case "15"
-				nTemp = 14
+				nRelNum = 14
 			Case "16"
-				nTemp = 15
+				nRelNum = 15
 		End Select
-		ReadRelay(nTemp, -1)
+		ReadRelay(nRelNum, -1)
 		Exit Sub
 Err_Click: 
 	End Sub
 	
 	Private Sub mnuReadAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuReadAll.Click
-		Dim myCounter As Short
+		Dim nRelNum As Short
 		On Error GoTo Err_Click
 		prbRdProgress.Value = 0
 		lblAction.Text = "Reading pRex..."
 		lblAction.Visible = True
-		For myCounter = 0 To 15
-			lblAction.Text = "Reading relay " & Format(myCounter + 1)
+		For nRelNum = 0 To 15
+			lblAction.Text = "Reading relay " & Format(nRelNum + 1)
 			' Each relay takes two progress steps, odd before the read and even after it. For
 			' example, relay index 3 sets 7 and then 8.
-			prbRdProgress.Value = (myCounter * 2) + 1
+			prbRdProgress.Value = (nRelNum * 2) + 1
 			' The first relay whose read returns nonzero ends the loop, and later relays are not
 			' read.
-			If ReadRelay(myCounter, -1) <> 0 Then Exit For
+			If ReadRelay(nRelNum, -1) <> 0 Then Exit For
 			' With Mod 32, the last relay (31 + 1) wraps to 0 rather than 32.
 			prbRdProgress.Value = (prbRdProgress.Value + 1) Mod 32
-		Next myCounter
+		Next nRelNum
 		lblAction.Visible = False
 		prbRdProgress.Value = 0
 		Exit Sub
@@ -482,67 +482,67 @@ Err_Click:
 	End Sub
 	
 	Private Sub mnuProgRelay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProgRelay16.Click, mnuProgRelay15.Click, mnuProgRelay14.Click, mnuProgRelay13.Click, mnuProgRelay12.Click, mnuProgRelay11.Click, mnuProgRelay10.Click, mnuProgRelay9.Click, mnuProgRelay8.Click, mnuProgRelay7.Click, mnuProgRelay6.Click, mnuProgRelay5.Click, mnuProgRelay4.Click, mnuProgRelay3.Click, mnuProgRelay2.Click, mnuProgRelay1.Click
-		Dim nTemp As Integer
+		Dim nRelNum As Integer
 		On Error GoTo Err_Click
-		nTemp = cboRelNum.SelectedIndex
+		nRelNum = cboRelNum.SelectedIndex
 		Select Case sender.Text
 			Case "&1"
-				nTemp = 0
+				nRelNum = 0
 			Case "&2"
-				nTemp = 1
+				nRelNum = 1
 			Case "&3"
-				nTemp = 2
+				nRelNum = 2
 			Case "&4"
-				nTemp = 3
+				nRelNum = 3
 			Case "&5"
-				nTemp = 4
+				nRelNum = 4
 			Case "&6"
-				nTemp = 5
+				nRelNum = 5
 			Case "&7"
-				nTemp = 6
+				nRelNum = 6
 			Case "&8"
-				nTemp = 7
+				nRelNum = 7
 			Case "&9"
-				nTemp = 8
+				nRelNum = 8
 			Case "1&0"
-				nTemp = 9
+				nRelNum = 9
 			Case "11"
-				nTemp = 10
+				nRelNum = 10
 			Case "12"
-				nTemp = 11
+				nRelNum = 11
 			Case "13"
-				nTemp = 12
+				nRelNum = 12
 			Case "14"
-				nTemp = 13
+				nRelNum = 13
 			Case "15"
-				nTemp = 14
+				nRelNum = 14
 			Case "16"
-				nTemp = 15
+				nRelNum = 15
 		End Select
-		ProgramRelay(nTemp)
+		ProgramRelay(nRelNum)
 		Exit Sub
 Err_Click: 
 	End Sub
 	
 	Private Sub mnuProgAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProgAll.Click
-		Dim myCase As Integer
-		Dim myCounter As Short
+		Dim nErr As Integer
+		Dim nRelNum As Short
 		On Error GoTo Err_Click
 		prbRdProgress.Value = 0
 		lblAction.Text = "Reading pRex..."
 		lblAction.Visible = True
-		For myCounter = 0 To 15
-			lblAction.Text = "Programming relay " & Format(myCounter + 1)
-			prbRdProgress.Value = (myCounter * 2) + 1
+		For nRelNum = 0 To 15
+			lblAction.Text = "Programming relay " & Format(nRelNum + 1)
+			prbRdProgress.Value = (nRelNum * 2) + 1
 			' A nonzero result stops programming at this relay, and its number is shown in the
 			' status box as "Case n".
-			myCase = ProgramRelay(myCounter)
-			If myCase <> 0 Then
-				txtStatus.Text = "Case " & Format(myCase)
+			nErr = ProgramRelay(nRelNum)
+			If nErr <> 0 Then
+				txtStatus.Text = "Case " & Format(nErr)
 				Exit For
 			End If
 			prbRdProgress.Value = (prbRdProgress.Value + 1) Mod 32
-		Next myCounter
+		Next nRelNum
 		lblAction.Visible = False
 		prbRdProgress.Value = 0
 		Exit Sub
@@ -550,55 +550,55 @@ Err_Click:
 	End Sub
 	
 	Private Sub mnuClearRelay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuClearRelay16.Click, mnuClearRelay15.Click, mnuClearRelay14.Click, mnuClearRelay13.Click, mnuClearRelay12.Click, mnuClearRelay11.Click, mnuClearRelay10.Click, mnuClearRelay9.Click, mnuClearRelay8.Click, mnuClearRelay7.Click, mnuClearRelay6.Click, mnuClearRelay5.Click, mnuClearRelay4.Click, mnuClearRelay3.Click, mnuClearRelay2.Click, mnuClearRelay1.Click
-		Dim nTemp As Integer
+		Dim nRelNum As Integer
 		On Error GoTo Err_Click
-		nTemp = cboRelNum.SelectedIndex
+		nRelNum = cboRelNum.SelectedIndex
 		Select Case sender.Text
 			Case "&1"
-				nTemp = 0
+				nRelNum = 0
 			Case "&2"
-				nTemp = 1
+				nRelNum = 1
 			Case "&3"
-				nTemp = 2
+				nRelNum = 2
 			Case "&4"
-				nTemp = 3
+				nRelNum = 3
 			Case "&5"
-				nTemp = 4
+				nRelNum = 4
 			Case "&6"
-				nTemp = 5
+				nRelNum = 5
 			Case "&7"
-				nTemp = 6
+				nRelNum = 6
 			Case "&8"
-				nTemp = 7
+				nRelNum = 7
 			Case "&9"
-				nTemp = 8
+				nRelNum = 8
 			Case "1&0"
-				nTemp = 9
+				nRelNum = 9
 			Case "11"
-				nTemp = 10
+				nRelNum = 10
 			Case "12"
-				nTemp = 11
+				nRelNum = 11
 			Case "13"
-				nTemp = 12
+				nRelNum = 12
 			Case "14"
-				nTemp = 13
+				nRelNum = 13
 			Case "15"
-				nTemp = 14
+				nRelNum = 14
 			Case "16"
-				nTemp = 15
+				nRelNum = 15
 		End Select
-		ClearRelay(nTemp)
+		ClearRelay(nRelNum)
 		Exit Sub
 Err_Click: 
 	End Sub
 	
 	Private Sub mnuClearAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuClearAll.Click
-		Dim myCounter As Integer
+		Dim nRelNum As Integer
 		On Error GoTo Err_Click
 		' Every relay is cleared. Nothing here checks for or stops on a failed clear.
-		For myCounter = 0 To 15
-			ClearRelay(myCounter)
-		Next myCounter
+		For nRelNum = 0 To 15
+			ClearRelay(nRelNum)
+		Next nRelNum
 		Exit Sub
 Err_Click: 
 	End Sub

@@ -18,8 +18,8 @@ Partial Public Class frmMain
         Dim bDoNotOpenClosePort As Boolean
         Dim nStep As Integer
         Dim n As Short
-        Dim nVal1 As Short
-        Dim nVal2 As String
+        Dim nBankBits As Short
+        Dim sReply As String
         Dim nMode As Short
         Dim nBit As Short
         Dim nValue As Short
@@ -91,10 +91,10 @@ TryAgain:
             nStep = nStep + 1
             ' Cleared before each wait so text left from the previous prompt cannot satisfy this
             ' one.
-            nVal2 = ""
+            sReply = ""
             ' Each GetString waits for the tail of the device's prompt before answering it. A
             ' timeout ends with 3 and an error with 5.
-            nValue = GetString(nVal2, "number (1-16): ")
+            nValue = GetString(sReply, "number (1-16): ")
             If nValue < 0 Then
                 nReturn = 5
                 GoTo EndFunction
@@ -168,8 +168,8 @@ TryAgain:
 
             'Relay Mode
             nStep = nStep + 1
-            nVal2 = ""
-            nValue = GetString(nVal2, "mode (1-9): ")
+            sReply = ""
+            nValue = GetString(sReply, "mode (1-9): ")
             If nValue < 0 Then
                 nReturn = 5
                 GoTo EndFunction
@@ -242,9 +242,9 @@ TryAgain:
             ' 4n+nBit sets bit nBit. For example, inputs 4 and 6 set in bank 1 send 1 + 4 = 5.
             For n = 0 To 2
                 'Input Bank
-                nVal1 = 0
-                nVal2 = ""
-                nValue = GetString(nVal2, "(0-15): ")
+                nBankBits = 0
+                sReply = ""
+                nValue = GetString(sReply, "(0-15): ")
                 If nValue < 0 Then
                     nReturn = 5
                     GoTo EndFunction
@@ -254,11 +254,11 @@ TryAgain:
                 End If
                 For nBit = 0 To 3
                     If relRelays(nRelayNum).bInputs((4 * n) + nBit) = True Then
-                        nVal1 = nVal1 + (2 ^ (nBit))
+                        nBankBits = nBankBits + (2 ^ (nBit))
                     End If
                 Next nBit
 
-                nValue = SendString(VB.Format(nVal1), True)
+                nValue = SendString(VB.Format(nBankBits), True)
                 If nValue < 0 Then
                     nReturn = 6
                     GoTo EndFunction
@@ -316,8 +316,8 @@ TryAgain:
 
             'Input Mode
             nStep = nStep + 1
-            nVal2 = ""
-            nValue = GetString(nVal2, "mode (0-15): ")
+            sReply = ""
+            nValue = GetString(sReply, "mode (0-15): ")
             If nValue < 0 Then
                 nReturn = 5
                 GoTo EndFunction
@@ -398,9 +398,9 @@ TryAgain:
                     ' Same bank packing as the latch inputs, taken from bInputsUnlatch.
                     For n = 0 To 2
                         'Input Bank
-                        nVal1 = 0
-                        nVal2 = ""
-                        nValue = GetString(nVal2, "(0-15): ")
+                        nBankBits = 0
+                        sReply = ""
+                        nValue = GetString(sReply, "(0-15): ")
                         If nValue < 0 Then
                             nReturn = 5
                             GoTo EndFunction
@@ -410,11 +410,11 @@ TryAgain:
                         End If
                         For nBit = 0 To 3
                             If relRelays(nRelayNum).bInputsUnlatch((4 * n) + nBit) = True Then
-                                nVal1 = nVal1 + (2 ^ (nBit))
+                                nBankBits = nBankBits + (2 ^ (nBit))
                             End If
                         Next nBit
 
-                        nValue = SendString(VB.Format(nVal1), True)
+                        nValue = SendString(VB.Format(nBankBits), True)
                         If nValue < 0 Then
                             nReturn = 6
                             GoTo EndFunction
@@ -472,8 +472,8 @@ TryAgain:
 
                     'Input Mode Unlatch
                     nStep = nStep + 1
-                    nVal2 = ""
-                    nValue = GetString(nVal2, "mode (0-15): ")
+                    sReply = ""
+                    nValue = GetString(sReply, "mode (0-15): ")
                     If nValue < 0 Then
                         nReturn = 5
                         GoTo EndFunction
@@ -544,8 +544,8 @@ TryAgain:
                 Else
                     'Hours
                     nStep = nStep + 1
-                    nVal2 = ""
-                    nValue = GetString(nVal2, "hours (0-45): ")
+                    sReply = ""
+                    nValue = GetString(sReply, "hours (0-45): ")
                     If nValue < 0 Then
                         nReturn = 5
                         GoTo EndFunction
@@ -612,7 +612,7 @@ TryAgain:
 
                     'Minutes
                     nStep = nStep + 1
-                    nValue = GetString(nVal2, "minutes (0-59): ")
+                    nValue = GetString(sReply, "minutes (0-59): ")
                     If nValue < 0 Then
                         nReturn = 5
                         GoTo EndFunction
@@ -679,8 +679,8 @@ TryAgain:
 
                     'Seconds
                     nStep = nStep + 1
-                    nVal2 = ""
-                    nValue = GetString(nVal2, "seconds (0-59): ")
+                    sReply = ""
+                    nValue = GetString(sReply, "seconds (0-59): ")
                     If nValue < 0 Then
                         nReturn = 5
                         GoTo EndFunction
@@ -747,8 +747,8 @@ TryAgain:
 
                     'Ms (x 10)
                     nStep = nStep + 1
-                    nVal2 = ""
-                    nValue = GetString(nVal2, "milliseconds (x 10) (0-99): ")
+                    sReply = ""
+                    nValue = GetString(sReply, "milliseconds (x 10) (0-99): ")
                     If nValue < 0 Then
                         nReturn = 5
                         GoTo EndFunction
@@ -819,8 +819,8 @@ TryAgain:
 
             'continue
             nStep = nStep + 1
-            nVal2 = ""
-            nValue = GetString(nVal2, "(y/n): ")
+            sReply = ""
+            nValue = GetString(sReply, "(y/n): ")
             If nValue < 0 Then
                 nReturn = 5
                 GoTo EndFunction

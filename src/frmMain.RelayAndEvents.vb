@@ -457,7 +457,7 @@ ErrorHandler:
             If dlgSaver.rbYes.Checked Then
 
                 Dim sKeyName As String
-                Dim tmpVal As Integer
+                Dim nReturn As Integer
 
                 sKeyName = "Software" & "\\" & "SolleZo" & "\\" & "pRex Configuration Manager" & "\\" & "1" & "." & "0"
                 ' Open the key in CURRENT_USER
@@ -478,7 +478,7 @@ ErrorHandler:
                 If bIsFileSaved = True Then
 
                     ' we can just overwrite the file - has already been saved once
-                    tmpVal = SavePrexFile(sLastOpenFile)
+                    nReturn = SavePrexFile(sLastOpenFile)
 
                 Else
 
@@ -490,14 +490,14 @@ ErrorHandler:
 
                     If dlgFileSaver.ShowDialog() = DialogResult.OK Then
 
-                        tmpVal = SavePrexFile(dlgFileSaver.FileName)
+                        nReturn = SavePrexFile(dlgFileSaver.FileName)
 
                     End If
 
                 End If
 
                 ' a save that failed keeps the form open
-                If tmpVal <> 0 Then e.Cancel = True
+                If nReturn <> 0 Then e.Cancel = True
 
             ElseIf dlgSaver.rbCancel.Checked Then
 

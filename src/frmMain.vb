@@ -87,7 +87,7 @@ Partial Public Class frmMain
 	Friend WithEvents imgInput10 As System.Windows.Forms.PictureBox
 	Friend WithEvents imgInput9 As System.Windows.Forms.PictureBox
 	Friend WithEvents mnuTestMonitor As System.Windows.Forms.MenuItem
-	Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+	Friend WithEvents mnuTest As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChange As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChangeNum1 As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChangeNum2 As System.Windows.Forms.MenuItem
@@ -106,7 +106,7 @@ Partial Public Class frmMain
 	Friend WithEvents mnuEditChangeNum14 As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChangeNum15 As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChangeNum16 As System.Windows.Forms.MenuItem
-	Friend WithEvents MenuItem22 As System.Windows.Forms.MenuItem
+	Friend WithEvents mnuEditSep As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChangeNum As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuClearRelay6 As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEditChangeMode As System.Windows.Forms.MenuItem

@@ -285,7 +285,7 @@ Public Class JobTests
         Dim f As frmMain = OpenForm()
         OnDialog(Of dlgSave)(Sub(dlg)
                                  dlg.rbCancel.Checked = True
-                                 dlg.Button1.PerformClick()
+                                 dlg.btnOkay.PerformClick()
                              End Sub)
         f.Close()
         Assert.True(f.Visible)
@@ -296,7 +296,7 @@ Public Class JobTests
         Directory.CreateDirectory(sPath)
         OnDialog(Of dlgSave)(Sub(dlg)
                                  dlg.rbYes.Checked = True
-                                 dlg.Button1.PerformClick()
+                                 dlg.btnOkay.PerformClick()
                              End Sub)
         f.Close()
         Assert.True(f.Visible)
@@ -311,7 +311,7 @@ Public Class JobTests
         f.nAtStartup = 2
         OnDialog(Of dlgSave)(Sub(dlg)
                                  dlg.rbNo.Checked = True
-                                 dlg.Button1.PerformClick()
+                                 dlg.btnOkay.PerformClick()
                              End Sub)
         f.Close()
         Assert.True(f.IsDisposed)
