@@ -107,7 +107,6 @@ Handle_error:
 
         Dim bValue As Byte()
 
-        Dim nErr As Int16
         Dim ii As Int32
         ' ReDim with Length gives Length + 1 bytes, and only the first Length of them are written.
         ReDim bValue(sStringToWrite.Length)
@@ -136,7 +135,6 @@ Handle_error:
     Private Function OpenPrexFile(ByRef sPath As String)
         On Error GoTo Handle_error
 
-        Dim nErr As Int16
         ' An upper bound of 16 gives 17 elements. All of them are created, but only 0-15 are
         ' filled from the file and copied out.
         Dim objRelay(16) As Relay
@@ -194,9 +192,7 @@ Handle_error:
         txtStatus.Text = sLine & vbNewLine
 
         sLine = sr.ReadLine()
-        sLine2Compare = COLUMN_HEADER
-
-        If sLine.Equals(sLine2Compare) = False Then
+        If sLine.Equals(COLUMN_HEADER) = False Then
             txtStatus.Text = "Incorrect file format"
             OpenPrexFile = 4
             sr.Close()
@@ -236,9 +232,9 @@ Handle_error:
             ' first character is input 12 (index 11). "000000000001" sets only bInputs(0).
             For ii = 11 To 0 Step -1
                 sChar = sLine.Chars(nPos)
-                If sChar = CStr(0) Then
+                If sChar = "0" Then
                     objRelay(nRelNum).bInputs(ii) = False
-                ElseIf sChar = CStr(1) Then
+                ElseIf sChar = "1" Then
                     objRelay(nRelNum).bInputs(ii) = True
                 Else
                     txtStatus.Text = "Incorrect file format"
@@ -260,9 +256,9 @@ Handle_error:
             ' Same bit order as the latch map. The +7 above skips ", BIN ".
             For ii = 11 To 0 Step -1
                 sChar = sLine.Chars(nPos)
-                If sChar = CStr(0) Then
+                If sChar = "0" Then
                     objRelay(nRelNum).bInputsUnlatch(ii) = False
-                ElseIf sChar = CStr(1) Then
+                ElseIf sChar = "1" Then
                     objRelay(nRelNum).bInputsUnlatch(ii) = True
                 Else
                     txtStatus.Text = "Incorrect file format"
@@ -292,9 +288,9 @@ Handle_error:
             nPos += 2
             'Get PC control boolean
             sChar = sLine.Chars(nPos)
-            If sChar = CStr(0) Then
+            If sChar = "0" Then
                 objRelay(nRelNum).bPCControl = False
-            ElseIf sChar = CStr(1) Then
+            ElseIf sChar = "1" Then
                 objRelay(nRelNum).bPCControl = True
             Else
                 txtStatus.Text = "Incorrect file format"
@@ -311,7 +307,7 @@ Handle_error:
         Next nRelNum
 
         ' Redraws the controls for the selected relay now that its data has been replaced.
-        ChangeRelayNum(CShort(cboRelNum.SelectedIndex))
+        ChangeRelayNum(cboRelNum.SelectedIndex)
         sr.Close()
 
         'Save to registry the location of the current pRex file as the last opened
@@ -379,7 +375,7 @@ Handle_error:
         ' relay whose ReadRelay returns nonzero.
         For ii = 0 To 15
             lblAction.Text = "Reading relay " & Format((ii + 1), "")
-            prbRdProgress.Value = CInt(ii * 2 + 1)
+            prbRdProgress.Value = ii * 2 + 1
             nErr = ReadRelay(ii, -1)
             If nErr <> 0 Then
                 Exit For
@@ -411,7 +407,7 @@ Handle_error:
         ' and its code is shown in the status box.
         For nRelNum = 0 To 15
             lblAction.Text = "Programming relay " & Format((nRelNum + 1), "")
-            prbRdProgress.Value = CInt(nRelNum * 2 + 1)
+            prbRdProgress.Value = nRelNum * 2 + 1
             nErr = ProgramRelay(nRelNum)
             If nErr <> 0 Then
                 txtStatus.Text = "Case " & Format(nErr, "")
@@ -433,7 +429,7 @@ Handle_error:
     Private Sub cboRelNum_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboRelNum.SelectedIndexChanged
         On Error GoTo Handle_error
 
-        ChangeRelayNum(CShort(cboRelNum.SelectedIndex))
+        ChangeRelayNum(cboRelNum.SelectedIndex)
         Exit Sub
 
 Handle_error:
@@ -569,7 +565,6 @@ Handle_error:
 
         Dim bPortIsOpen As Boolean
         Dim bFirstChar As Boolean
-        Dim nErr As Int32
         Dim sReply As String
         Dim nNumValue As Int32
 
@@ -805,7 +800,7 @@ Handle_error:
 
         ' Clicking the relay image steps through relays 0-15 and wraps to 0.
         cboRelNum.SelectedIndex = (cboRelNum.SelectedIndex + 1) Mod 16
-        ChangeRelayNum(CShort(cboRelNum.SelectedIndex))
+        ChangeRelayNum(cboRelNum.SelectedIndex)
         Exit Sub
 
 Handle_error:
@@ -817,7 +812,6 @@ Handle_error:
 
         Dim bPortIsOpen As Boolean
         Dim bFirstChar As Boolean
-        Dim nErr As Int32
         Dim sReply As String
         Dim nNumValue As Int32
 
@@ -950,7 +944,6 @@ Handle_error:
         'Send latch command
         Dim bPortIsOpen As Boolean
         Dim bFirstChar As Boolean
-        Dim nErr As Int32
         Dim sReply As String
         Dim nNumValue As Int32
 
@@ -1079,13 +1072,7 @@ Handle_error:
         On Error GoTo Handle_error
 
         Dim fAtDialog As OpenFileDialog
-        Dim nInputNum As Int32
-        Dim nRelNum As Int32
-        Dim bRelay As Boolean
-        Dim sbCurDir(1000) As Byte
-        Dim sCurDir As String
         Dim nErr As Int32
-        Dim sPath As String = ""
 
         fAtDialog = New OpenFileDialog
         fAtDialog.Filter = "pRex Config files (*.csv)|*.csv|All files (*.*)|*.*"

@@ -407,7 +407,7 @@ GoToStart:
 						mnuEditChangeModeLatch.Checked = True
 						mnuEditChangeModeLatch.DefaultItem = True
 				End Select
-				cboRelMode.SelectedIndex = CShort(i)
+				cboRelMode.SelectedIndex = i
 				ChangeRelayMode(i)
 			End If
 		End If
@@ -517,7 +517,7 @@ GoToStart:
 						mnuChangeInmodeNil.Checked = True
 						mnuChangeInmodeNil.DefaultItem = True
 				End Select
-				cboInputMode.SelectedIndex = CShort(i)
+				cboInputMode.SelectedIndex = i
 				ChangeInputMode(i)
 			End If
 		End If
@@ -567,13 +567,12 @@ GoToStart:
 					' The input image is redrawn only when it differs from the new value. Inputs
 					' are passed 1-based.
 					If (nRelayNum = cboRelNum.SelectedIndex) And Not (relRelays(nRelayNum).bIsAtUnlatch) And (bInputIsOn(i)) Then
-						ChangeInputImage(CShort(i + 1), CShort(0))
+						ChangeInputImage(i + 1, False)
 					End If
 					relRelays(nRelayNum).bInputs(i) = False
 				ElseIf cInput = "1" Then 
 					If (nRelayNum = cboRelNum.SelectedIndex) And Not (relRelays(nRelayNum).bIsAtUnlatch) And Not (bInputIsOn(i)) Then
-						' -1 means on and 0 means off, matching VB True and False.
-						ChangeInputImage(CShort(i + 1), CShort(-1))
+						ChangeInputImage(i + 1, True)
 					End If
 					relRelays(nRelayNum).bInputs(i) = True
 				ElseIf cInput = ControlChars.Cr Then 
@@ -692,7 +691,7 @@ BeginUnlatchOps:
 							mnuChangeInmodeNil.Checked = True
 							mnuChangeInmodeNil.DefaultItem = True
 					End Select
-					cboInputMode.SelectedIndex = CShort(i)
+					cboInputMode.SelectedIndex = i
 					ChangeInputMode(i)
 			End If
 		End If
@@ -736,13 +735,13 @@ BeginUnlatchOps:
 				
 				If cInput = "0" Then
 					If (nRelayNum = cboRelNum.SelectedIndex) And (relRelays(nRelayNum).bIsAtUnlatch) And (bInputIsOn(i)) Then
-						ChangeInputImage(CShort(i + 1), CShort(0))
+						ChangeInputImage(i + 1, False)
 					End If
 					' Unlatch inputs are kept apart from the latch inputs in bInputs.
 					relRelays(nRelayNum).bInputsUnlatch(i) = False
 				ElseIf cInput = "1" Then 
 					If (nRelayNum = cboRelNum.SelectedIndex) And (relRelays(nRelayNum).bIsAtUnlatch) And Not (bInputIsOn(i)) Then
-						ChangeInputImage(CShort(i + 1), CShort(-1))
+						ChangeInputImage(i + 1, True)
 					End If
 					relRelays(nRelayNum).bInputsUnlatch(i) = True
 				ElseIf cInput = ControlChars.Cr Then 

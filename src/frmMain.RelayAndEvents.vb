@@ -87,15 +87,13 @@ Partial Public Class frmMain
         On Error GoTo ErrorHandler
 
         ' Latched and unlatched states keep separate input modes in nInMode and nInModeUnlatch.
-        ' The extra parentheses around SelectedIndex pass a copy, so ChangeRelayNum cannot change
-        ' the index.
         If rbLatch.Checked = True Then
 
             'mark latched state
             relRelays(cboRelNum.SelectedIndex).bIsAtUnlatch = False
 
             'change relay mode and input states 
-            ChangeRelayNum((cboRelNum.SelectedIndex))
+            ChangeRelayNum(cboRelNum.SelectedIndex)
 
             'copy over the input mode array 
             cboInputMode.SelectedIndex = relRelays(cboRelNum.SelectedIndex).nInMode
@@ -109,7 +107,7 @@ Partial Public Class frmMain
             relRelays(cboRelNum.SelectedIndex).bIsAtUnlatch = True
 
             'change relay mode and input states 
-            ChangeRelayNum((cboRelNum.SelectedIndex))
+            ChangeRelayNum(cboRelNum.SelectedIndex)
 
             'copy over the input mode array 
             cboInputMode.SelectedIndex = relRelays(cboRelNum.SelectedIndex).nInModeUnlatch

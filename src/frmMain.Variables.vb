@@ -49,7 +49,4 @@ Partial Public Class frmMain
     Friend sLastFile As String = ""                 'Name of last file opened or saved
     Friend bIsFileSaved As Boolean = False          'False if the currently open dataset has changes that haven't yet been saved
 
-    '1.5
-    '1.5 end
-
 End Class
