@@ -87,7 +87,7 @@ Partial Public Class frmMain
             rkSettings.Close()
         End If
 
-        Me.Text = "pRex Configuration Manager - " & sPath
+        Me.Text = FORM_HEADER & " - " & sPath
         ' Marks the data as saved and enables File > Save now that sPath names a known file.
         bIsFileSaved = True
         mnuFileSave.Enabled = True
@@ -137,7 +137,7 @@ Handle_error:
 
         ' An upper bound of 16 gives 17 elements. All of them are created, but only 0-15 are
         ' filled from the file and copied out.
-        Dim objRelay(16) As Relay
+        Dim objRelay(NUM_RELAYS) As Relay
         Dim ii As Int32
         Dim nRelNum As Int32
         Dim nRelMode As Int32
@@ -152,8 +152,8 @@ Handle_error:
 
         Dim sr As StreamReader
 
-        For nRelNum = 0 To 16
-            objRelay(nRelNum) = New Relay(12)
+        For nRelNum = 0 To NUM_RELAYS
+            objRelay(nRelNum) = New Relay(NUM_INPUTS)
         Next nRelNum
 
         sr = New StreamReader(sPath)
@@ -324,7 +324,7 @@ Handle_error:
             rkSettings.Close()
         End If
 
-        Me.Text = "pRex Configuration Manager - " & sPath
+        Me.Text = FORM_HEADER & " - " & sPath
 
         bIsFileSaved = True
         mnuFileSave.Enabled = True
@@ -342,7 +342,7 @@ Handle_error:
         ' handlers with an empty Handle_error.
         On Error GoTo Handle_error
 
-        ReadRelay(CShort(cboRelNum.SelectedIndex), -1)
+        ReadRelay(CShort(cboRelNum.SelectedIndex), READ_ALL)
 
         Exit Sub
 
@@ -376,7 +376,7 @@ Handle_error:
         For ii = 0 To 15
             lblAction.Text = "Reading relay " & Format((ii + 1), "")
             prbRdProgress.Value = ii * 2 + 1
-            nErr = ReadRelay(ii, -1)
+            nErr = ReadRelay(ii, READ_ALL)
             If nErr <> 0 Then
                 Exit For
             End If
@@ -799,7 +799,7 @@ Handle_error:
         On Error GoTo Handle_error
 
         ' Clicking the relay image steps through relays 0-15 and wraps to 0.
-        cboRelNum.SelectedIndex = (cboRelNum.SelectedIndex + 1) Mod 16
+        cboRelNum.SelectedIndex = (cboRelNum.SelectedIndex + 1) Mod NUM_RELAYS
         ChangeRelayNum(cboRelNum.SelectedIndex)
         Exit Sub
 

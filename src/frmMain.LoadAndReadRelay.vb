@@ -126,11 +126,11 @@ CloseError:
         ' The API expects a null-terminated name.
         sCom = "\\.\COM" & CStr(COMNum) & Chr(0)
 
-        ' Access 0 only queries the device, share mode 3 allows read and write sharing, and 3
-        ' (OPEN_EXISTING) makes a missing port fail rather than be created.
+        ' Access 0 only queries the device, the share mode allows read and write sharing, and
+        ' OPEN_EXISTING makes a missing port fail rather than be created.
         lHandle = CreateFile(sCom, _
             0, _
-            3, Security, 3, 128, IntPtr.Zero)
+            FILE_SHARE_READ Or FILE_SHARE_WRITE, Security, OPEN_EXISTING, FILE_ATTRIBUTE_NORMAL, IntPtr.Zero)
 
         If lHandle = New IntPtr(-1) Then
             COMAvailable = False
@@ -299,7 +299,7 @@ GoToStart:
 			GoTo exitread
 		End If
 		
-		If (nParam And 1) Then
+		If (nParam And READ_REL_MODE) Then
 			iLineNum = iLineNum + 1
 			sInput = ""
 			iResult = GetString(sInput, vbCr)
@@ -315,27 +315,27 @@ GoToStart:
 			' The indices follow the order of cboRelMode. Text that matches nothing counts as
 			' Momentary (0).
 			If InStr(sInput, "Momentary") Then
-				i = 0
+				i = REL_MODE_MOM
 			ElseIf InStr(sInput, "Toggle") Then 
-				i = 1
+				i = REL_MODE_TOG
 			ElseIf InStr(sInput, "Leading-Edge") Then 
-				i = 2
+				i = REL_MODE_LE
 			ElseIf InStr(sInput, "Trailing-Edge") Then 
-				i = 3
+				i = REL_MODE_TE
 			ElseIf InStr(sInput, "Either-Edge") Then 
-				i = 4
+				i = REL_MODE_EE
 			ElseIf InStr(sInput, "Pulse-Stretch") Then 
-				i = 5
+				i = REL_MODE_PS
 			ElseIf InStr(sInput, "Min-Time") Then 
-				i = 6
+				i = REL_MODE_MIN
 			ElseIf InStr(sInput, "Max-Time") Then 
-				i = 7
+				i = REL_MODE_MAX
 			ElseIf InStr(sInput, "Debounce") Then 
-				i = 8
+				i = REL_MODE_DEB
 			ElseIf InStr(sInput, "Latching") Then 
-				i = 9
+				i = REL_MODE_LATCH
 			Else
-				i = 0
+				i = REL_MODE_MOM
 			End If
 			
 			relRelays(nRelayNum).nRelMode = i
@@ -425,7 +425,7 @@ GoToStart:
 			GoTo exitread
 		End If
 		
-		If (nParam And 2) Then
+		If (nParam And READ_IN_MODE) Then
 			iLineNum = iLineNum + 1
 			sInput = ""
 			iResult = GetString(sInput, vbCr)
@@ -441,23 +441,23 @@ GoToStart:
 			' Order matters because InStr matches substrings. NXOR holds XOR and OR, NOR holds OR,
 			' NAND holds AND, and NIL holds IL, so the longer names must be tested first.
 			If InStr(sInput, "NXOR") Then
-				i = 6
+				i = IN_MODE_NXOR
 			ElseIf InStr(sInput, "NOR") Then 
-				i = 4
+				i = IN_MODE_NOR
 			ElseIf InStr(sInput, "XOR") Then 
-				i = 2
+				i = IN_MODE_XOR
 			ElseIf InStr(sInput, "OR") Then 
-				i = 0
+				i = IN_MODE_OR
 			ElseIf InStr(sInput, "NAND") Then 
-				i = 5
+				i = IN_MODE_NAND
 			ElseIf InStr(sInput, "AND") Then 
-				i = 1
+				i = IN_MODE_AND
 			ElseIf InStr(sInput, "NIL") Then 
-				i = 7
+				i = IN_MODE_NIL
 			ElseIf InStr(sInput, "IL") Then 
-				i = 3
+				i = IN_MODE_IL
 			Else
-				i = 0
+				i = IN_MODE_OR
 			End If
 			
 			relRelays(nRelayNum).nInMode = i
@@ -555,7 +555,7 @@ GoToStart:
 		End If
 		
 		'$ Input image 1:
-		If (nParam And 4) Then
+		If (nParam And READ_IN_MAP) Then
 			i = 11
 			
 			Do 
@@ -586,7 +586,7 @@ GoToStart:
 BeginUnlatchOps: 
 		'*** Unlatch options follow, we'll need to reset the modem if not able to continue reading
 		
-		If relRelays(nRelayNum).nRelMode <> 9 Then
+		If relRelays(nRelayNum).nRelMode <> REL_MODE_LATCH Then
 			GoTo NextOption
 		End If
 		
@@ -602,7 +602,7 @@ BeginUnlatchOps:
 			GoTo exitread
 		End If
 		
-		If (nParam And 2) Then
+		If (nParam And READ_IN_MODE) Then
 			iLineNum = iLineNum + 1
 			sInput = ""
 			iResult = GetString(sInput, vbCr)
@@ -616,23 +616,23 @@ BeginUnlatchOps:
 			End If
 			
 			If InStr(sInput, "NXOR") Then
-				i = 6
+				i = IN_MODE_NXOR
 			ElseIf InStr(sInput, "NOR") Then 
-				i = 4
+				i = IN_MODE_NOR
 			ElseIf InStr(sInput, "XOR") Then 
-				i = 2
+				i = IN_MODE_XOR
 			ElseIf InStr(sInput, "OR") Then 
-				i = 0
+				i = IN_MODE_OR
 			ElseIf InStr(sInput, "NAND") Then 
-				i = 5
+				i = IN_MODE_NAND
 			ElseIf InStr(sInput, "AND") Then 
-				i = 1
+				i = IN_MODE_AND
 			ElseIf InStr(sInput, "NIL") Then 
-				i = 7
+				i = IN_MODE_NIL
 			ElseIf InStr(sInput, "IL") Then 
-				i = 3
+				i = IN_MODE_IL
 			Else
-				i = 0
+				i = IN_MODE_OR
 			End If
 			
 			relRelays(nRelayNum).nInModeUnlatch = i
@@ -727,7 +727,7 @@ BeginUnlatchOps:
 		End If
 		
 		'$ Input image 1:
-		If (nParam And 4) Then
+		If (nParam And READ_IN_MAP) Then
 			i = 11
 			
 			Do 
@@ -764,7 +764,7 @@ NextOption:
 			GoTo exitread
 		End If
 		
-		If nParam And 8 Then
+		If nParam And READ_CNTR Then
 			iLineNum = iLineNum + 1
 			' The "&H" prefix makes Val read the hex digits after the "0x" prompt. For example
 			' "&H1F4" gives 500.
@@ -808,7 +808,7 @@ NextOption:
 			GoTo exitread
 		End If
 		
-		If nParam And 16 Then
+		If nParam And READ_REL_STAT Then
 			iLineNum = iLineNum + 1
 			sInput = ""
 			iResult = GetString(sInput, vbCr)
@@ -842,7 +842,7 @@ NextOption:
 			GoTo exitread
 		End If
 		
-		If nParam And 32 Then
+		If nParam And READ_SER_CTRL Then
 			iLineNum = iLineNum + 1
 			sInput = ""
 			iResult = GetString(sInput, vbCr)

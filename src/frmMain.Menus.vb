@@ -453,7 +453,7 @@ Err_Click:
 			Case "16"
 				nRelNum = 15
 		End Select
-		ReadRelay(nRelNum, -1)
+		ReadRelay(nRelNum, READ_ALL)
 		Exit Sub
 Err_Click: 
 	End Sub
@@ -471,7 +471,7 @@ Err_Click:
 			prbRdProgress.Value = (nRelNum * 2) + 1
 			' The first relay whose read returns nonzero ends the loop, and later relays are not
 			' read.
-			If ReadRelay(nRelNum, -1) <> 0 Then Exit For
+			If ReadRelay(nRelNum, READ_ALL) <> 0 Then Exit For
 			' With Mod 32, the last relay (31 + 1) wraps to 0 rather than 32.
 			prbRdProgress.Value = (prbRdProgress.Value + 1) Mod 32
 		Next nRelNum

@@ -391,8 +391,8 @@ TryAgain:
             ' Modes 0 and 1 have no further settings. Mode 9 and above sends the unlatch inputs
             ' and mode. Modes 2 up to 8 send the delay. ChangeRelayMode likewise disables the time
             ' controls for modes below 2 and for mode 9.
-            If relRelays(nRelayNum).nRelMode >= 2 Then
-                If relRelays(nRelayNum).nRelMode >= 9 Then
+            If relRelays(nRelayNum).nRelMode >= REL_MODE_LE Then
+                If relRelays(nRelayNum).nRelMode >= REL_MODE_LATCH Then
                     'Inputs unlatch
                     nStep = nStep + 1
                     ' Same bank packing as the latch inputs, taken from bInputsUnlatch.
@@ -895,9 +895,9 @@ EndFunction:								             'Exit Function procedure
 
         relRelays(nRelayNum).lCntr = 0
         relRelays(nRelayNum).UpdateTime()
-        relRelays(nRelayNum).nRelMode = 0
-        relRelays(nRelayNum).nInMode = 0
-        relRelays(nRelayNum).nInModeUnlatch = 0
+        relRelays(nRelayNum).nRelMode = REL_MODE_MOM
+        relRelays(nRelayNum).nInMode = IN_MODE_OR
+        relRelays(nRelayNum).nInModeUnlatch = IN_MODE_OR
 
         For n = 0 To 11
             relRelays(nRelayNum).bInputs(n) = False
@@ -998,7 +998,7 @@ EndSub:										        'Exit Sub procedure
 
             ' In mode 9 the form shows either the latch or the unlatch input set, chosen by
             ' bIsAtUnlatch.
-            If relRelays(nRelayNum).nRelMode = 9 Then
+            If relRelays(nRelayNum).nRelMode = REL_MODE_LATCH Then
                 'do for latch and unlatch
                 If relRelays(nRelayNum).bIsAtUnlatch = False Then
 
@@ -1031,7 +1031,7 @@ EndSub:										        'Exit Sub procedure
         Next n
 
         'Input Mode
-        If relRelays(nRelayNum).nRelMode = 9 Then
+        If relRelays(nRelayNum).nRelMode = REL_MODE_LATCH Then
             'unlatch/latch mode
             If relRelays(nRelayNum).bIsAtUnlatch = False Then
                 If relRelays(nRelayNum).nInMode <> cboInputMode.SelectedIndex Then
@@ -1093,7 +1093,7 @@ EndSub:
 
         On Error GoTo ErrHandler
 
-        If shRelayMode < 2 Or shRelayMode = 9 Then
+        If shRelayMode < REL_MODE_LE Or shRelayMode = REL_MODE_LATCH Then
             'time delay or unlatch mode is not valid
             fraTime.Enabled = False
             'Hours
@@ -1111,7 +1111,7 @@ EndSub:
             txtSecs.Enabled = False
             lblSecs.Enabled = False
             lblSliSecs.Enabled = False
-            If shRelayMode = 9 Then
+            If shRelayMode = REL_MODE_LATCH Then
                 rbLatch.Enabled = True
                 rbUnlatch.Enabled = True
                 rbLatch.Checked = True
@@ -1155,21 +1155,21 @@ EndSub:
         Dim sImgName As String
 
         Select Case shInputMode
-            Case 0
+            Case IN_MODE_OR
                 sImgName = "OR"
-            Case 1
+            Case IN_MODE_AND
                 sImgName = "AND"
-            Case 2
+            Case IN_MODE_XOR
                 sImgName = "XOR"
-            Case 3
+            Case IN_MODE_IL
                 sImgName = "IL"
-            Case 4
+            Case IN_MODE_NOR
                 sImgName = "NOR"
-            Case 5
+            Case IN_MODE_NAND
                 sImgName = "NAND"
-            Case 6
+            Case IN_MODE_NXOR
                 sImgName = "NXOR"
-            Case 7
+            Case IN_MODE_NIL
                 sImgName = "NIL"
             ' Unknown indices fall back to the OR picture.
             Case Else
@@ -1304,11 +1304,11 @@ EndFunction:
             ' nTimer is not advanced inside this loop. DoEvents lets pending events, such as
             ' tmrTimer's, run on this thread and keeps the form responsive while waiting.
             System.Windows.Forms.Application.DoEvents()
-        Loop Until (InStr(sRcBuffer, sWaitString) Or nTimer > 30)
+        Loop Until (InStr(sRcBuffer, sWaitString) Or nTimer > READ_TIMEOUT)
 	
         tmrTimer.Enabled = False
 	
-        If nTimer > 30 Then
+        If nTimer > READ_TIMEOUT Then
             'timed out waiting for string to be returned
             GetString = 1
             GoTo EndFunction
@@ -1428,7 +1428,7 @@ EndFunction:
 
             ReadRcvBuffer = RcvBuffer(RcvRdPointer)
             ' The buffer has 1024 slots, and the read index wraps from 1023 back to 0.
-            RcvRdPointer = (RcvRdPointer + 1) Mod 1024
+            RcvRdPointer = (RcvRdPointer + 1) Mod RCV_BUFFER_SIZE
             ' GetString polls RcvCount rather than the indices, so it must drop by one for each
             ' character read.
             RcvCount = RcvCount - 1							                'decrement character counter

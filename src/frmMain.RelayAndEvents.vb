@@ -196,7 +196,7 @@ ErrorHandler:
         If comSerPort.InBufferCount <= 0 Then Exit Sub
         ' Equal pointers mean the buffer is empty, so when the next write slot would reach the
         ' read pointer the incoming data is dropped.
-        If (RcvWrPointer + 1) Mod 1024 = RcvRdPointer Then Exit Sub
+        If (RcvWrPointer + 1) Mod RCV_BUFFER_SIZE = RcvRdPointer Then Exit Sub
 
         ' data is waiting                                   
         StrBuff = CStr(comSerPort.InputData)
@@ -205,12 +205,12 @@ ErrorHandler:
         For iLoop = 0 To StrBuff.Length - 1
 
             ' a full buffer drops the rest of the burst
-            If (RcvWrPointer + 1) Mod 1024 = RcvRdPointer Then Exit For
+            If (RcvWrPointer + 1) Mod RCV_BUFFER_SIZE = RcvRdPointer Then Exit For
             ' copy each received character into the ring buffer
             RcvBuffer(RcvWrPointer) = StrBuff.Chars(iLoop)
             ' RcvBuffer must hold at least 1024 chars, because the write pointer wraps from 1023
             ' back to 0.
-            RcvWrPointer = (RcvWrPointer + 1) Mod 1024
+            RcvWrPointer = (RcvWrPointer + 1) Mod RCV_BUFFER_SIZE
             RcvCount = RcvCount + 1
 
         Next

@@ -29,7 +29,7 @@ Partial Public Class frmMain
 
     '***Form-level variables:
     'Rcv Buffer:
-    Private RcvBuffer(1024) As Char                 'Rcv buffer (incoming characters are placed here)
+    Private RcvBuffer(RCV_BUFFER_SIZE) As Char                 'Rcv buffer (incoming characters are placed here)
     ''' <summary>
     ''' VB array bounds are inclusive, so RcvBuffer has 1025 slots and any valid read or write index
     ''' lies from 0 to 1024.
@@ -37,12 +37,12 @@ Partial Public Class frmMain
     Private RcvRdPointer As Integer = 0             'Points to next char to be read from rcv buffer
     Private RcvWrPointer As Integer = 0             'Points to next free spot in rcv buffer
     'Variables used to answer commands:
-    Private bInputIsOn(12) As Boolean
+    Private bInputIsOn(NUM_INPUTS) As Boolean
     ''' <summary>
     ''' Same inclusive-bound rule: 17 elements, indices 0 to 16. The elements stay Nothing until a
     ''' Relay is assigned to each.
     ''' </summary>
-    Private relRelays(16) As Relay
+    Private relRelays(NUM_RELAYS) As Relay
     Private nSerPort As Integer = 1
     '***Form-level variables for File Operations:
     Friend nAtStartup As Integer = 1             'Length of time (seconds) before app's "at startup" code executes
