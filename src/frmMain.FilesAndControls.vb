@@ -1071,17 +1071,17 @@ Handle_error:
     Private Sub mnuFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpen.Click
         On Error GoTo Handle_error
 
-        Dim fAtDialog As OpenFileDialog
+        Dim dlgOpenFile As OpenFileDialog
         Dim nErr As Int32
 
-        fAtDialog = New OpenFileDialog
-        fAtDialog.Filter = "pRex Config files (*.csv)|*.csv|All files (*.*)|*.*"
-        fAtDialog.FilterIndex = 1
+        dlgOpenFile = New OpenFileDialog
+        dlgOpenFile.Filter = "pRex Config files (*.csv)|*.csv|All files (*.*)|*.*"
+        dlgOpenFile.FilterIndex = 1
         ' RestoreDirectory sets the process's current directory back once the dialog closes.
-        fAtDialog.RestoreDirectory = True
+        dlgOpenFile.RestoreDirectory = True
 
-        If (fAtDialog.ShowDialog() = DialogResult.OK) Then
-            nErr = OpenPrexFile(fAtDialog.FileName)
+        If (dlgOpenFile.ShowDialog() = DialogResult.OK) Then
+            nErr = OpenPrexFile(dlgOpenFile.FileName)
         Else
             Exit Sub
         End If
@@ -1094,16 +1094,16 @@ Handle_error:
     Private Sub mnuFileSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileSaveAs.Click
         On Error GoTo Handle_error
 
-        Dim fCfgFile As SaveFileDialog
+        Dim dlgSaveFile As SaveFileDialog
         Dim nErr As Int32
 
-        fCfgFile = New SaveFileDialog
-        fCfgFile.Filter = "pRex Config files (*.csv)|*.csv|All files (*.*)|*.*"
-        fCfgFile.FilterIndex = 1
-        fCfgFile.RestoreDirectory = True
+        dlgSaveFile = New SaveFileDialog
+        dlgSaveFile.Filter = "pRex Config files (*.csv)|*.csv|All files (*.*)|*.*"
+        dlgSaveFile.FilterIndex = 1
+        dlgSaveFile.RestoreDirectory = True
 
-        If (fCfgFile.ShowDialog() = DialogResult.OK) Then
-            nErr = SavePrexFile(fCfgFile.FileName)
+        If (dlgSaveFile.ShowDialog() = DialogResult.OK) Then
+            nErr = SavePrexFile(dlgSaveFile.FileName)
         Else
             Exit Sub
         End If
