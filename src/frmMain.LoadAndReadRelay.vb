@@ -124,7 +124,7 @@ CloseError:
         Dim sCom As String
 
         ' The API expects a null-terminated name.
-        sCom = "\\.\COM" & CStr(COMNum) & Chr(0)
+        sCom = "\\.\COM" & CStr(COMNum) & ControlChars.NullChar
 
         ' Access 0 only queries the device, the share mode allows read and write sharing, and
         ' OPEN_EXISTING makes a missing port fail rather than be created.

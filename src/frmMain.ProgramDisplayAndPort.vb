@@ -141,7 +141,7 @@ TryAgain:
 
             nStep = nStep + 1
             ' Each answer is ended with a carriage return, sent with bGetAck off.
-            nValue = SendChar(Chr(&HD), False)
+            nValue = SendChar(ControlChars.Cr, False)
             If nValue < 0 Then
                 nReturn = 2
                 GoTo EndFunction
@@ -210,7 +210,7 @@ TryAgain:
             End If
 
             nStep = nStep + 1
-            nValue = SendChar(Chr(&HD), False)			             'carriage return
+            nValue = SendChar(ControlChars.Cr, False)
             If nValue < 0 Then
                 nReturn = 2
                 GoTo EndFunction
@@ -287,7 +287,7 @@ TryAgain:
                     End Select
                 End If
 
-                nValue = SendChar(Chr(&HD), False)
+                nValue = SendChar(ControlChars.Cr, False)
                 If nValue < 0 Then
                     nReturn = 2
                     GoTo EndFunction
@@ -363,7 +363,7 @@ TryAgain:
             End If
 
             nStep = nStep + 1
-            nValue = SendChar(Chr(&HD), False)			             'carriage return
+            nValue = SendChar(ControlChars.Cr, False)
             If nValue < 0 Then
                 nReturn = 2
                 GoTo EndFunction
@@ -443,7 +443,7 @@ TryAgain:
                             End Select
                         End If
 
-                        nValue = SendChar(Chr(&HD), False)
+                        nValue = SendChar(ControlChars.Cr, False)
                         If nValue < 0 Then
                             nReturn = 2
                             GoTo EndFunction
@@ -517,7 +517,7 @@ TryAgain:
                     End If
 
                     nStep = nStep + 1
-                    nValue = SendChar(Chr(&HD), False)			             'carriage return
+                    nValue = SendChar(ControlChars.Cr, False)
                     If nValue < 0 Then
                         nReturn = 2
                         GoTo EndFunction
@@ -585,7 +585,7 @@ TryAgain:
                     End If
 
                     nStep = nStep + 1
-                    nValue = SendChar(Chr(&HD), False)			             'carriage return
+                    nValue = SendChar(ControlChars.Cr, False)
                     If nValue < 0 Then
                         nReturn = 2
                         GoTo EndFunction
@@ -652,7 +652,7 @@ TryAgain:
                     End If
 
                     nStep = nStep + 1
-                    nValue = SendChar(Chr(&HD), False)			             'carriage return
+                    nValue = SendChar(ControlChars.Cr, False)
                     If nValue < 0 Then
                         nReturn = 2
                         GoTo EndFunction
@@ -720,7 +720,7 @@ TryAgain:
                     End If
 
                     nStep = nStep + 1
-                    nValue = SendChar(Chr(&HD), False)			             'carriage return
+                    nValue = SendChar(ControlChars.Cr, False)
                     If nValue < 0 Then
                         nReturn = 2
                         GoTo EndFunction
@@ -789,7 +789,7 @@ TryAgain:
                     End If
 
                     nStep = nStep + 1
-                    nValue = SendChar(Chr(&HD), False)			             'carriage return
+                    nValue = SendChar(ControlChars.Cr, False)
                     If nValue < 0 Then
                         nReturn = 2
                         GoTo EndFunction

@@ -134,7 +134,7 @@ ErrorHandler:
         If e.KeyChar < "0" Or e.KeyChar > "9" Then
 
             ' numeric, backspace, or return keys are ok
-            If e.KeyChar <> Chr(8) And e.KeyChar <> Chr(13) And e.KeyChar <> Chr(127) Then
+            If e.KeyChar <> ControlChars.Back And e.KeyChar <> ControlChars.Cr And e.KeyChar <> Chr(127) Then
 
                 ' Handled rejects the key so it never reaches the text box. The GoTo only leaves
                 ' the handler.
@@ -145,7 +145,7 @@ ErrorHandler:
             End If
 
             ' check for enter/return key
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
 
                 ' check for valid value
                 If txtHrs.Text = "" Or Val(txtHrs.Text) < 0 Then
@@ -258,7 +258,7 @@ ErrorHandler:
         If e.KeyChar < "0" Or e.KeyChar > "9" Then
 
             ' numeric, backspace, or return keys are only ok
-            If e.KeyChar <> Chr(8) And e.KeyChar <> Chr(13) And e.KeyChar <> Chr(127) Then
+            If e.KeyChar <> ControlChars.Back And e.KeyChar <> ControlChars.Cr And e.KeyChar <> Chr(127) Then
 
                 e.Handled = True
 
@@ -267,7 +267,7 @@ ErrorHandler:
             End If
 
             ' check for enter/return key
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
 
                 ' check for valid value
                 If txtMins.Text = "" Or Val(txtMins.Text) < 0 Then
@@ -343,7 +343,7 @@ ErrorHandler:
         If e.KeyChar < "0" Or e.KeyChar > "9" Then
 
             ' numeric, period, backspace, or return keys are only ok
-            If e.KeyChar <> Chr(8) And e.KeyChar <> Chr(13) And e.KeyChar <> Chr(127) And e.KeyChar <> "." Then
+            If e.KeyChar <> ControlChars.Back And e.KeyChar <> ControlChars.Cr And e.KeyChar <> Chr(127) And e.KeyChar <> "." Then
 
                 e.Handled = True
 
@@ -352,7 +352,7 @@ ErrorHandler:
             End If
 
             ' check for enter/return key
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
 
                 ' check for valid value
                 If txtSecs.Text = "" Or Val(txtSecs.Text) < 0 Then

@@ -45,7 +45,7 @@ Partial Public Class frmMain
     Private relRelays(NUM_RELAYS) As Relay
     Private nSerPort As Integer = 1
     '***Form-level variables for File Operations:
-    Friend nAtStartup As Integer = 1             'Length of time (seconds) before app's "at startup" code executes
+    Friend nAtStartup As Integer = 1             'At startup: 1 reads the pRex, 2 loads the last file, 3 starts blank
     Friend sLastFile As String = ""                 'Name of last file opened or saved
     Friend bIsFileSaved As Boolean = False          'False if the currently open dataset has changes that haven't yet been saved
 
