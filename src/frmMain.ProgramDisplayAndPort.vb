@@ -931,39 +931,39 @@ EndFunction:								             'Exit Function procedure
 
         'Change the name of the file to be read in based on the input state
         If bInputOn = True Then
-            sInputFile = (sImgDir & "Input" & VB.Format(nInputNum) & "_On.gif")
+            sImgFile = (sImgDir & "Input" & VB.Format(nInputNum) & "_On.gif")
             bInputIsOn(nInputNum - 1) = True					'store input state
         Else
-            sInputFile = (sImgDir & "Input" & VB.Format(nInputNum) & "_Off.gif")
+            sImgFile = (sImgDir & "Input" & VB.Format(nInputNum) & "_Off.gif")
             bInputIsOn(nInputNum - 1) = False					'store input state
         End If
 
         Select Case nInputNum
 
             Case 1
-                imgInput1.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput1.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 2
-                imgInput2.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput2.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 3
-                imgInput3.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput3.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 4
-                imgInput4.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput4.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 5
-                imgInput5.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput5.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 6
-                imgInput6.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput6.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 7
-                imgInput7.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput7.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 8
-                imgInput8.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput8.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 9
-                imgInput9.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput9.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 10
-                imgInput10.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput10.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 11
-                imgInput11.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput11.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
             Case 12
-                imgInput12.Image = System.Drawing.Bitmap.FromFile(sInputFile) 'set bitmap
+                imgInput12.Image = System.Drawing.Bitmap.FromFile(sImgFile) 'set bitmap
 
         End Select
 
@@ -984,8 +984,8 @@ EndSub:										        'Exit Sub procedure
 
         Dim n As Short
 
-        sInputFile = (sImgDir & "Relay" & (nRelayNum + 1) & ".gif")
-        imgRelay.Image = System.Drawing.Bitmap.FromFile(sInputFile)
+        sImgFile = (sImgDir & "Relay" & (nRelayNum + 1) & ".gif")
+        imgRelay.Image = System.Drawing.Bitmap.FromFile(sImgFile)
 
         'Relay Mode
         If cboRelMode.SelectedIndex <> relRelays(nRelayNum).nRelMode Then
@@ -1176,9 +1176,9 @@ EndSub:
                 sImgName = "OR"
         End Select
 
-        sInputFile = (sImgDir & "pRex" & sImgName & "_small.gif")
+        sImgFile = (sImgDir & "pRex" & sImgName & "_small.gif")
 
-        imgLogicGate.Image = System.Drawing.Bitmap.FromFile(sInputFile)
+        imgLogicGate.Image = System.Drawing.Bitmap.FromFile(sImgFile)
 
         GoTo EndSub
 

@@ -286,7 +286,7 @@ Partial Public Class frmMain
 	Private bPrexIsThere As Boolean
 	Private sImgDir As String
 	' pRex Related Variables
-	Private sInputFile As String ' file with input mappings
+	Private sImgFile As String ' picture file being loaded
 	' Relay structure
 	Private nTimer As Short
 	Private nTimerCount As Short
